@@ -26,7 +26,7 @@ Public Class main
         ' A missing delay value falls back to 10 seconds.
         DelayTime = Convert.ToInt32(XMLres.MainNode.NamespaceNode("Page0").GetValue("Page0", "DelayStartUp", 10))
 
-        PathToFile = Application.StartupPath & "\TrafficMonitor.exe"
+        PathToFile = System.IO.Path.Combine(Application.StartupPath, "TrafficMonitor.exe")
 
         Thread = New System.Threading.Thread(AddressOf Main_Thread)
         Thread.Priority = System.Threading.ThreadPriority.Highest
