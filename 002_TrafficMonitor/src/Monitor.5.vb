@@ -382,7 +382,7 @@ Partial Friend Class Monitor
         ' Fires once per disappearance: InterfacesIsNothing stays True until CreatePCC finds
         ' an interface again. None of the clocks or alert counters below advance while the
         ' selected instance is missing.
-        If Not PCC.InstanceExists(SaveSelectedInterfaceName) Then
+        If Array.IndexOf(PCC.GetInstanceNames(), SaveSelectedInterfaceName) < 0 Then
             If Not InterfacesIsNothing Then
                 ' LockCreatePCC is held only while the values are cleared, so CreatePCC is not
                 ' run against a half-reset state.

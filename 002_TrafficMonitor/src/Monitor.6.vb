@@ -8,9 +8,6 @@ Imports System.Threading
 Partial Class Monitor
     Inherits mmvLibrary.Windows.Forms.Form
 
-    Public Declare Auto Function DestroyIcon Lib "user32" ( _
-      ByVal hIcon As IntPtr _
-    ) As Boolean
 
 
 

@@ -424,7 +424,7 @@ Partial Class Monitor
 
     Friend Function ChangeLanguage(ByVal LanguageName As String) As Boolean
         Dim FindLang As Boolean = False, ResCultureInfo As CultureInfo()
-        ResCultureInfo = CultureInfo.GetCultures(CultureTypes.InstalledWin32Cultures)
+        ResCultureInfo = CultureInfo.GetCultures(CultureTypes.AllCultures)
         For i As Integer = 0 To ResCultureInfo.Length - 1
             ' The name is compared without regard to case with the first word of each installed
             ' culture's English name. For example, "Russian (Russia)" gives "Russian".

@@ -267,7 +267,7 @@ Partial Friend Class Monitor
 
     <STAThread()> Friend Shared Sub Main()
 
-        If System.Environment.OSVersion.Platform <> System.PlatformID.Win32NT Then
+        If System.Environment.OSVersion.Platform <> System.PlatformID.Win32NT AndAlso System.Environment.OSVersion.Platform <> System.PlatformID.Unix Then
             MsgBox("Excuse, but the given program works only under platform WinNT" & Chr(13) & _
                    Chr(10) & "Performance of the program will be interrupted!", MsgBoxStyle.Exclamation)
             End

@@ -56,7 +56,7 @@ Class OSD_Form
         Me.BackColor = Color.FromArgb(1, 1, 1)
         Me.TransparencyKey = Color.FromArgb(1, 1, 1)
 
-        Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.ShowInTaskbar = False
         Me.ControlBox = False
 
@@ -235,7 +235,7 @@ Class OSD_Form
 
         Select Case e.Button
 
-            Case Windows.Forms.MouseButtons.Left
+            Case System.Windows.Forms.MouseButtons.Left
 
                 tempRectangleF = New RectangleF(0, 0, pWidth, pHeight)
                 FormIsMoved = tempRectangleF.Contains(e.X, e.Y)
@@ -244,7 +244,7 @@ Class OSD_Form
                 ' frame. The form itself only moves on MouseUp.
                 If FormIsMoved = True Then Me.Cursor = Cursors.SizeAll : CurX = e.X : CurY = e.Y : CurLeft = Me.Left : CurTop = Me.Top : DrawMovedBorder()
 
-            Case Windows.Forms.MouseButtons.Right
+            Case System.Windows.Forms.MouseButtons.Right
 
                 ' Any previous menus are closed first, so only one pair exists at a time.
                 If Not CM_FastColorOptions Is Nothing Then CM_FastColorOptions.Close() : CM_FastColorOptions = Nothing
@@ -323,7 +323,7 @@ Class OSD_Form
                 AddHandler CM_FastOptions.SelectedItem, AddressOf CM_FastOptions_SelectedItem
                 CM_FastOptions.Show(Me, Control.MousePosition)
 
-            Case Windows.Forms.MouseButtons.Middle
+            Case System.Windows.Forms.MouseButtons.Middle
 
                 If refMonitor.Opt.OSD_AutoShowFocusCursor = True Then
 
@@ -349,7 +349,7 @@ Class OSD_Form
 
     Private Sub OSD_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
 
-        If e.Button = Windows.Forms.MouseButtons.Left AndAlso FormIsMoved = True Then
+        If e.Button = System.Windows.Forms.MouseButtons.Left AndAlso FormIsMoved = True Then
 
             ' The reversible frame is XOR-drawn. Drawing it again at the old position erases it
             ' before it is drawn at the new one.
@@ -460,7 +460,7 @@ Class OSD_Form
 
                 FD.Font = refMonitor.Opt.OSD_Font
 
-                If FD.ShowDialog = Windows.Forms.DialogResult.OK Then
+                If FD.ShowDialog = System.Windows.Forms.DialogResult.OK Then
 
                     refMonitor.Opt.OSD_Font = FD.Font
                     ' Width is reset so the next Refresh can shrink the form to fit a smaller
@@ -502,7 +502,7 @@ Class OSD_Form
         tempCD.Color = tempcColor
 
         ' Cancel keeps the old colour and applies nothing.
-        If tempCD.ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        If tempCD.ShowDialog = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
 
         Select Case e.Index
             Case 0 : refMonitor.Opt.Colors(68) = tempCD.Color
