@@ -40,7 +40,7 @@ Partial Class Monitor
         SaveSI = -1 'Form_Load
         NotResizeForm = True
 
-        Me.StartPosition = FormStartPosition.CenterScreen
+        Me.StartPosition = FormStartPosition.Manual
 
         FistStartUpCreateRectangles = True
 
