@@ -17,7 +17,9 @@ Friend Module MonitorHost
         Dim Watch As Stopwatch = Stopwatch.StartNew()
         While Watch.Elapsed.TotalSeconds < 30
             For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                If TypeOf F Is Monitor AndAlso F.IsHandleCreated AndAlso F.Visible Then Return CType(F, Monitor)
+                ' The window shows before Monitor_Load has run; the first tick of the scan timer, which sets MyIP,
+                ' comes after it.
+                If TypeOf F Is Monitor AndAlso F.IsHandleCreated AndAlso F.Visible AndAlso OnUI(F, Function() CType(F, Monitor).MyIP) IsNot Nothing Then Return CType(F, Monitor)
             Next
             Threading.Thread.Sleep(100)
         End While

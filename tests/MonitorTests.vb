@@ -30,4 +30,89 @@ Imports Traffic_Monitor
         Quit(M)
     End Sub
 
+    ' GetValueString: bytes show in KB below a million and MB above, bits in Kbit, volumes in the LU_Type unit;
+    ' CB6 chooses between the value alone, value and unit, and the short name before it.
+    <Test()> Public Sub ValueTextFollowsUnitsAndFormat()
+        Dim M As Monitor = Start()
+        Dim Texts As String() = OnUI(M, Function()
+                                            Dim Name As String = Nothing, Value As String = Nothing
+                                            M.Opt.CB6 = 2 : M.Opt.IsKbSet = False
+                                            M.CV(5) = 512 : Dim KB As String = M.GetValueString(5, Name, Value)
+                                            M.CV(5) = 3145728 : Dim MB As String = M.GetValueString(5, Name, Value)
+                                            M.Opt.IsKbSet = True
+                                            M.CV(5) = 2048 : Dim Kbit As String = M.GetValueString(5, Name, Value)
+                                            M.LU_Type = 2 : M.CV(12) = 3221225472 : Dim GB As String = M.GetValueString(12, Name, Value)
+                                            M.Opt.CB6 = 0 : Dim Bare As String = M.GetValueString(12, Name, Value)
+                                            M.Opt.CB6 = 3 : Dim Named As String = M.GetValueString(12, Name, Value)
+                                            Return New String() {KB, MB, Kbit, GB, Bare, Named, Value}
+                                        End Function)
+        Quit(M)
+        Dim Res As mmvLibrary.HelperClasses.Resource = Monitor.Res
+        Assert.That(Texts(0), [Is].EqualTo((0.5).ToString("0.00") & " " & Res.GetString("2", "NAME_TYPE")))
+        Assert.That(Texts(1), [Is].EqualTo((3).ToString("0.00") & " " & Res.GetString("8", "NAME_TYPE")))
+        Assert.That(Texts(2), [Is].EqualTo((16).ToString("0.00") & " " & Res.GetString("3", "NAME_TYPE")))
+        Assert.That(Texts(3), [Is].EqualTo((3).ToString("0.00") & " " & Res.GetString("10", "NAME_TYPE")))
+        Assert.That(Texts(4), [Is].EqualTo((3).ToString("0.00")))
+        Assert.That(Texts(5), [Is].EqualTo(Res.GetString("13", "SHORT_NAMES_COUNTERS") & ": " & (3).ToString("0.00")))
+        Assert.That(Texts(6), [Is].EqualTo(Texts(3)))
+    End Sub
+
+    ' SaveOptions and LoadOptions keep every kind of value: numbers, flags, texts, fonts, colours and byte lists.
+    <Test()> Public Sub OptionsSurviveSaveAndLoad()
+        Dim M As Monitor = Start()
+        Dim Back As Object() = OnUI(M, Function()
+                                           M.Opt.NUD8 = 42 : M.Opt.IsKbSet = True : M.Opt.OSD_PathToIcon = "icon.ico"
+                                           M.Opt.LabelFont = New Font("Arial", 12, FontStyle.Italic) : M.Opt.Colors(40) = Color.FromArgb(10, 20, 30)
+                                           M.Opt.OSD_CountersQueue = New Byte() {3, 1, 2} : M.LU_Type = 2
+                                           M.SaveOptions()
+                                           M.Opt.NUD8 = 1 : M.Opt.IsKbSet = False : M.Opt.OSD_PathToIcon = "" : M.Opt.LabelFont = Nothing
+                                           M.Opt.Colors(40) = Color.Empty : M.Opt.OSD_CountersQueue = Nothing : M.LU_Type = 0
+                                           M.LoadOptions()
+                                           Return New Object() {M.Opt.NUD8, M.Opt.IsKbSet, M.Opt.OSD_PathToIcon, M.Opt.LabelFont, M.Opt.Colors(40).ToArgb(), M.Opt.OSD_CountersQueue, M.LU_Type}
+                                       End Function)
+        Quit(M)
+        Assert.That(Back(0), [Is].EqualTo(42))
+        Assert.That(Back(1), [Is].True)
+        Assert.That(Back(2), [Is].EqualTo("icon.ico"))
+        Assert.That(CType(Back(3), Font).Size, [Is].EqualTo(12))
+        Assert.That(CType(Back(3), Font).Italic, [Is].True)
+        Assert.That(Back(4), [Is].EqualTo(Color.FromArgb(10, 20, 30).ToArgb()))
+        Assert.That(Back(5), [Is].EqualTo(New Byte() {3, 1, 2}))
+        Assert.That(Back(6), [Is].EqualTo(CByte(2)))
+    End Sub
+
+    ' CreatePCC keeps a saved interface that exists and falls back to the first one for a name that does not.
+    <Test()> Public Sub InterfaceChoiceKeepsKnownNamesOnly()
+        Dim M As Monitor = Start()
+        Dim Chosen As String() = OnUI(M, Function()
+                                             Dim Names As String() = M.PCC.GetInstanceNames()
+                                             M.SaveSelectedInterfaceName = Names(Names.Length - 1)
+                                             M.CreatePCC()
+                                             Dim Kept As String = M.SaveSelectedInterfaceName
+                                             M.SaveSelectedInterfaceName = "no such interface"
+                                             M.CreatePCC()
+                                             Return New String() {Names(Names.Length - 1), Kept, Names(0), M.SaveSelectedInterfaceName}
+                                         End Function)
+        Quit(M)
+        Assert.That(Chosen(1), [Is].EqualTo(Chosen(0)))
+        Assert.That(Chosen(3), [Is].EqualTo(Chosen(2)))
+    End Sub
+
+    ' Each tick the session clock runs and carries seconds into minutes and hours; the timer stops while paused.
+    <Test()> Public Sub ClocksCarryAndPause()
+        Dim M As Monitor = Start()
+        Dim Clocks As Integer() = OnUI(M, Function()
+                                              M.GTimeHour = 0 : M.GTimeMinute = 59 : M.GTimeSecond = 59
+                                              M.MTimeHour = 0 : M.MTimeMinute = 0 : M.MTimeSecond = 59
+                                              M.TimeIsPaused = False
+                                              Invoke(M, "ScanTimer_Elapsed", Nothing, EventArgs.Empty)
+                                              Dim Running As Integer() = {M.GTimeHour, M.GTimeMinute, M.GTimeSecond, M.MTimeMinute, M.MTimeSecond}
+                                              M.TimeIsPaused = True
+                                              Invoke(M, "ScanTimer_Elapsed", Nothing, EventArgs.Empty)
+                                              Return Running.Concat({M.MTimeMinute, M.MTimeSecond, M.GTimeSecond}).ToArray()
+                                          End Function)
+        Quit(M)
+        Assert.That(Clocks, [Is].EqualTo(New Integer() {1, 0, 0, 1, 0, 1, 0, 1}))
+    End Sub
+
 End Class
