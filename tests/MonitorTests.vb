@@ -115,4 +115,31 @@ Imports Traffic_Monitor
         Assert.That(Clocks, [Is].EqualTo(New Integer() {1, 0, 0, 1, 0, 1, 0, 1}))
     End Sub
 
+    ' M3: the tray gauges are repainted from the counters; hovering shows the speeds, totals, IP and clocks
+    ' under their own names; a left click hides and shows the window.
+    <Test()> Public Sub TrayIconsShowAndToggleTheWindow()
+        Dim M As Monitor = Start()
+        Threading.Thread.Sleep(1000)
+        Dim Tip As String = OnUI(M, Function()
+                                        Invoke(M, "NotifyIcons_1_2_MouseMove", M.NotifyIcon1, New MouseEventArgs(MouseButtons.None, 0, 0, 0, 0))
+                                        Return M.ToolTip.Text
+                                    End Function)
+        Dim Icon As Icon = OnUI(M, Function() M.NotifyIcon1.Icon)
+        Dim Left As New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)
+        Dim Shown As Boolean() = OnUI(M, Function()
+                                             Invoke(M, "NotifyIcons_1_2_MouseUp", M.NotifyIcon1, Left)
+                                             Dim Hidden As Boolean = M.Visible
+                                             Invoke(M, "NotifyIcons_1_2_MouseUp", M.NotifyIcon1, Left)
+                                             Return New Boolean() {Hidden, M.Visible}
+                                         End Function)
+        Dim Names As String() = M.ShortNameCounters
+        Quit(M)
+        Assert.That(Icon.Size, [Is].EqualTo(New Size(16, 16)))
+        For Each Index As Integer In New Integer() {1, 2, 10, 11, 12, 13, 0, 14, 15}
+            StringAssert.Contains(Names(Index) & ": ", Tip)
+        Next
+        StringAssert.DoesNotContain(Names(8) & ": ", Tip)
+        Assert.That(Shown, [Is].EqualTo(New Boolean() {False, True}))
+    End Sub
+
 End Class

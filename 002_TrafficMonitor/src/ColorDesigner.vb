@@ -20,6 +20,11 @@ Public Class ColorDesigner
         Me.SetStyle(ControlStyles.UserPaint, True)
 
         Me.Text = "TrafficMonitor - ColorDesigner"
+        ' The preview and the rows are painted at fixed places, so the buttons must not be scaled to a default
+        ' font of other width (Mono's); and the client size is set again now that the form has its caption
+        ' (Mono sized the window for none while the text was empty).
+        Me.AutoScale = False
+        Me.ClientSize = Me.ClientSize
 
         refColorSchemeName = ColorSchemeName
         refMonitor = Monitor

@@ -277,8 +277,8 @@ Partial Class Monitor
             ' LoadOptions and LoadOrSaveCurrentReportValue again.
             Try
 
-                ' With StartUpAutoEraseCV15 set, the three MTime fields keep their default of 0.
-                If Not Opt.StartUpAutoEraseCV15 Then
+                ' With StartUpAutoEraseCV15 set (read here, before LoadOptions), the three MTime fields keep their default of 0.
+                If Not Convert.ToBoolean(XMLres.MainNode.NamespaceNode("Page99").GetValue("Page99", "StartUpAutoEraseCV15", False)) Then
                     MTimeHour = XMLres.MainNode.GetValue("Label", "TH", 0)
                     MTimeMinute = XMLres.MainNode.GetValue("Label", "TM", 0)
                     MTimeSecond = XMLres.MainNode.GetValue("Label", "TS", 0)

@@ -500,12 +500,11 @@ Partial Friend Class Monitor
                     If (MTimeHour * 3600 + MTimeMinute * 60 + MTimeSecond) - WMC(9) = Opt.WM_SaveValues(9) Then bl_SaveTime = True
                 End If
                 If bl_SaveTime Then
-                    ' These messages come from the OPTIONS section, keys "14" and "15", not
-                    ' from GLOBAL.
-                    If Opt.WM_AllowTextMessages(WMC_Index) Then Me.TextMessage(WMC_Index, Res.GetString(Convert.ToString(WMC_Index + 6), Opt.WM_SaveValues(WMC_Index), Lang_Opt))
+                    ' These messages come from the GLOBAL section, keys "14" and "15".
+                    If Opt.WM_AllowTextMessages(WMC_Index) Then Me.TextMessage(WMC_Index, Res.GetString(Convert.ToString(WMC_Index + 6), Opt.WM_SaveValues(WMC_Index), Lang_G))
                     If Opt.WM_AllowSoundMessages(WMC_Index) Then Me.PlaySound(Opt.WM_PathSounds(WMC_Index))
                     If Opt.AddMessageToLog Then
-                        If Opt.WM_AllowTextMessages(WMC_Index) OrElse Opt.WM_AllowSoundMessages(WMC_Index) Then MSG_Log(Res.GetString(Convert.ToString(WMC_Index + 6), Opt.WM_SaveValues(WMC_Index), Lang_Opt))
+                        If Opt.WM_AllowTextMessages(WMC_Index) OrElse Opt.WM_AllowSoundMessages(WMC_Index) Then MSG_Log(Res.GetString(Convert.ToString(WMC_Index + 6), Opt.WM_SaveValues(WMC_Index), Lang_G))
                     End If
                 End If
             Next

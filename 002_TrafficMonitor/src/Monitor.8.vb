@@ -28,17 +28,16 @@ Partial Class Monitor
             TipText = ShortNameCounters(1) & ": " & Value1.ToString("##########0.00") & " " & TypeNameValues(1) & vbCrLf & _
                 ShortNameCounters(2) & ": " & Value2.ToString("##########0.00") & " " & TypeNameValues(1) & vbCrLf
             Value1 = CV(10) / 1024
-            TipText = TipText & ShortNameCounters(8) & ": " & Value1.ToString("##########0.00") & " " & TypeNameValues(3) & vbCrLf
+            TipText = TipText & ShortNameCounters(10) & ": " & Value1.ToString("##########0.00") & " " & TypeNameValues(3) & vbCrLf
             Value1 = CV(11) / 1024
-            TipText = TipText & ShortNameCounters(9) & ": " & Value1.ToString("##########0.00") & " " & TypeNameValues(3) & vbCrLf
+            TipText = TipText & ShortNameCounters(11) & ": " & Value1.ToString("##########0.00") & " " & TypeNameValues(3) & vbCrLf
             Value1 = CV(12) / 1024
             Value2 = CV(13) / 1024
-            TipText = TipText & ShortNameCounters(10) & ": " & Value1.ToString("##########0.00") & " " & TypeNameValues(3) & vbCrLf & _
-                ShortNameCounters(11) & ": " & Value2.ToString("##########0.00") & " " & TypeNameValues(3) & vbCrLf
-            ' ShortNameCounters needs at least 14 entries and CV at least 14.
+            TipText = TipText & ShortNameCounters(12) & ": " & Value1.ToString("##########0.00") & " " & TypeNameValues(3) & vbCrLf & _
+                ShortNameCounters(13) & ": " & Value2.ToString("##########0.00") & " " & TypeNameValues(3) & vbCrLf
             TipText = TipText & ShortNameCounters(0) & ": " & MyIP & vbCrLf
-            TipText = TipText & ShortNameCounters(12) & ": " & Format(GTimeHour, "00") & ":" & Format(GTimeMinute, "00") & ":" & Format(GTimeSecond, "00") & vbCrLf
-            TipText = TipText & ShortNameCounters(13) & ": " & Format(MTimeHour, "00") & ":" & Format(MTimeMinute, "00") & ":" & Format(MTimeSecond, "00")
+            TipText = TipText & ShortNameCounters(14) & ": " & Format(GTimeHour, "00") & ":" & Format(GTimeMinute, "00") & ":" & Format(GTimeSecond, "00") & vbCrLf
+            TipText = TipText & ShortNameCounters(15) & ": " & Format(MTimeHour, "00") & ":" & Format(MTimeMinute, "00") & ":" & Format(MTimeSecond, "00")
             ToolTip.ShowToolTip(TipText)
         End If
     End Sub
@@ -328,7 +327,7 @@ Partial Class Monitor
         For I = 0 To ALN.Length - 1
             ImagePath = Application.StartupPath & "\Language\" & ALN(I) & ".ico"
             If System.IO.File.Exists(ImagePath) Then
-                Img = Image.FromFile(ImagePath)
+                Img = Image.FromFile(ImagePath.Replace("\"c, System.IO.Path.DirectorySeparatorChar))
             Else
                 Img = Nothing
             End If
@@ -343,7 +342,7 @@ Partial Class Monitor
         DXSound.Volume(Opt.SoundVolume)
         ' When Play returns False, a system beep is played instead.
         If Not DXSound.Play(Path, False) Then
-            Beep()
+            System.Media.SystemSounds.Beep.Play()
         End If
     End Sub
 

@@ -266,7 +266,7 @@ Partial Class Monitor
         Try
             ' A short final record throws when read. The result is then False, but the records
             ' read before it are still handed back.
-            Do While BinR.PeekChar() <> -1
+            Do While FS.Position < FS.Length
                 'Заполняем новую структуру ReportValue
                 With Value
                     'Время
@@ -306,9 +306,7 @@ Partial Class Monitor
                 If Value.Date >= Now.Subtract(Span) Then NewReportCollection.Add(Value)
             Next
             LastIndex = NewReportCollection.Count - 1
-            ' If exactly one record remains, the file is left as is. If none remain, LastIndex is
-            ' -1 and the file is truncated to empty.
-            If LastIndex = 0 Then Exit Sub
+            ' If none remain, LastIndex is -1 and the file is truncated to empty.
             ' Nothing was dropped, so the file is not rewritten.
             If ReportCollection.Count = NewReportCollection.Count Then Exit Sub
             Try
@@ -485,7 +483,7 @@ Partial Class Monitor
         Dim I As Integer
         Dim II As Integer
         Dim StartIndex As Integer
-        Dim NewOSD_CountersQueue As Byte() = Nothing
+        Dim NewOSD_CountersQueue As Byte() = New Byte() {}
         If Opt.IsOneLine Then
             StartIndex = 2
         Else

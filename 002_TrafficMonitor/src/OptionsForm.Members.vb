@@ -56,6 +56,7 @@ Partial Friend Class OptionsForm
         SpecLabel.FocusableBorderColor = Monitor.Opt.Colors(27)
         ' GroupBox22 may paint before Load chooses the icon.
         OSD_Image = New Bitmap(Monitor.GetImage(13), 32, 32)
+        SetPagesLayout()
     End Sub
 
 #Region " Colors Options "
@@ -106,14 +107,24 @@ Partial Friend Class OptionsForm
         GroupBox15.Enabled = HasValue
         Button16.Enabled = HasValue
         NumericUpDown14.Value = Math.Min(Math.Max(WM_SaveValues(Index), NumericUpDown14.Minimum), NumericUpDown14.Maximum)
+        ' Also when the value is the same as the last event's.
+        NumericUpDown14_ValueChanged(Nothing, Nothing)
+        GroupBox13.Invalidate()
+        WarningMessageCounterValueRefresh()
+    End Sub
+
+    ''' <summary> Keeps the value of the selected event and shows it in Label9 in the event's unit. </summary>
+    Private Sub NumericUpDown14_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles NumericUpDown14.ValueChanged
+        Dim Index As Integer = ComboBox14.SelectedIndex
+        If Index < 0 Then Exit Sub
+        ' The box goes higher than an Integer holds.
+        WM_SaveValues(Index) = CInt(Math.Min(NumericUpDown14.Value, Integer.MaxValue))
         ' Events 12 and 13 are set in minutes.
         If Index = 12 OrElse Index = 13 Then
             Label9.Text = WM_ValueText(Index, WM_SaveValues(Index) * 60L)
         Else
             Label9.Text = WM_ValueText(Index, WM_SaveValues(Index))
         End If
-        GroupBox13.Invalidate()
-        WarningMessageCounterValueRefresh()
     End Sub
 
     ''' <summary> Shows in Label3 how far the counter of the selected event has run towards its

@@ -5,13 +5,15 @@ Imports System.Media
 
 Namespace mmvLibrary.HelperClasses
 
-    ' Plain stand-in for the DirectX sound device: plays a wave file through the framework's SoundPlayer.
+    ' Plain stand-in for the DirectX sound device: plays a wave file through the framework's SoundPlayer,
+    ' its PCM samples scaled to the volume.
     Public Class DXSound
         Private Level As Integer = 100
 
         Public Sub New(ByVal Owner As Control)
         End Sub
 
+        ' Value is a percent of the file's own loudness (1 to 100).
         Public Sub Volume(ByVal Value As Integer)
             Level = Value
         End Sub
@@ -19,7 +21,9 @@ Namespace mmvLibrary.HelperClasses
         ' True when the file could be played.
         Public Function Play(ByVal FileName As String, ByVal [Loop] As Boolean) As Boolean
             Try
-                Dim Player As New SoundPlayer(FileName.Replace("\"c, Path.DirectorySeparatorChar))
+                Dim Data() As Byte = File.ReadAllBytes(FileName.Replace("\"c, Path.DirectorySeparatorChar))
+                ScaleSamples(Data)
+                Dim Player As New SoundPlayer(New MemoryStream(Data))
                 Player.Load()
                 If [Loop] Then Player.PlayLooping() Else Player.Play()
                 Return True
@@ -27,6 +31,27 @@ Namespace mmvLibrary.HelperClasses
                 Return False
             End Try
         End Function
+
+        ' Scales the 8- or 16-bit PCM samples of the RIFF "data" chunk by Level; other formats stay as they are.
+        Private Sub ScaleSamples(ByVal Data() As Byte)
+            Dim Bits As Integer, Pos As Integer = 12
+            Do While Pos + 8 <= Data.Length
+                Dim Id As String = Text.Encoding.ASCII.GetString(Data, Pos, 4)
+                Dim Size As Integer = BitConverter.ToInt32(Data, Pos + 4)
+                If Id = "fmt " AndAlso BitConverter.ToInt16(Data, Pos + 8) = 1 Then Bits = BitConverter.ToInt16(Data, Pos + 22)
+                If Id = "data" AndAlso (Bits = 8 OrElse Bits = 16) Then
+                    Dim Last As Integer = Math.Min(Data.Length, Pos + 8 + Size) - Bits \ 8
+                    For I As Integer = Pos + 8 To Last Step Bits \ 8
+                        If Bits = 8 Then
+                            Data(I) = CByte((Data(I) - 128) * Level \ 100 + 128)
+                        Else
+                            BitConverter.GetBytes(CShort(BitConverter.ToInt16(Data, I) * Level \ 100)).CopyTo(Data, I)
+                        End If
+                    Next
+                End If
+                Pos += 8 + Math.Max(0, Size) + (Size And 1)
+            Loop
+        End Sub
     End Class
 
     Public NotInheritable Class Helper

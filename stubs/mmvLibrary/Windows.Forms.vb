@@ -40,6 +40,8 @@ Namespace mmvLibrary.Windows.Forms
         End Function
 
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            ' A click gives the form the keyboard focus, as activation on click does where a window manager runs.
+            If Not ContainsFocus Then Focus()
             If e.Button = MouseButtons.Left Then
                 DragEdges = EdgesAt(e.X, e.Y)
                 Dragging = DragEdges <> 0 OrElse AllowMoveWindow
