@@ -48,7 +48,7 @@ Imports Traffic_Monitor
         Schemes.Create("ColorSchemes", "Traffic_Monitor_ColorSchemes", "", False)
         Schemes.MainNode.NamespaceNode("Green").SetValue("Color", "8", Color.PaleGreen)
         Schemes.Save()
-        Dim M As Monitor = Started()
+        Dim M As Monitor = Start()
         Dim Shown As Func(Of Boolean) = Function() M.WarningMessage IsNot Nothing AndAlso CBool(Field(M, "WarningMessageIsShow"))
         Assert.That(WaitFor(M, Shown))
         Assert.That(OnUI(M, Function() M.WarningMessage.Text), [Is].EqualTo("The IP address has changed from 10.9.9.9 to " & M.MyIP & "."))
@@ -70,7 +70,7 @@ Imports Traffic_Monitor
     ' one minute later each time; the idle count restarts after its warning and on traffic; the session-time warning
     ' fires on its exact second with its own text; a lost interface warns once.
     <Test()> Public Sub ChecksFollowTheirThresholds()
-        Dim M As Monitor = Started()
+        Dim M As Monitor = Start()
         OnUI(M, Sub() CType(Field(M, "ScanTimer"), System.Windows.Forms.Timer).Stop())
         For Each I As Integer In New Integer() {5, 8, 12, 13}
             M.Opt.WM_AllowTextMessages(I) = True
@@ -125,7 +125,7 @@ Imports Traffic_Monitor
     ' MSG.log: the newest line first, line breaks dropped, and only MaxMessageInLog older lines kept.
     <Test()> Public Sub MessageLogKeepsTheNewestFirst()
         Save("Page4.1", "MaxMessageInLog", 3)
-        Dim M As Monitor = Started()
+        Dim M As Monitor = Start()
         For Each Text As String In New String() {"one", "two", "three", "four" & vbNewLine & "x", "five"}
             M.MSG_Log(Text)
         Next
@@ -145,7 +145,7 @@ Imports Traffic_Monitor
         Next
         Preset("yes", 0)
         EventLog.WriteEntry("RemoteAccess", "connected", EventLogEntryType.Information, 20158)
-        Dim M As Monitor = Started()
+        Dim M As Monitor = Start()
         Assert.That(CBool(Field(M, "RemoteConnected")))
         Assert.That(Shows(M, "no", 1024))
         Assert.That(WaitFor(M, Function() M.RTimeSecond >= 3))
@@ -172,7 +172,7 @@ Imports Traffic_Monitor
     <Test()> Public Sub ConnectAndDisconnectApplyTheRemoteOptions()
         Save("Page8", "RO_IFRestore", True)
         Preset("no", 0)
-        Dim M As Monitor = Started()
+        Dim M As Monitor = Start()
         Dim EF As Action(Of Boolean) = Sub(Connected)
                                            OnUI(M, Sub()
                                                        SetField(M, "RemoteConnected", Connected)
@@ -214,7 +214,7 @@ Imports Traffic_Monitor
     <Test()> Public Sub StartUpWritesAndDeletesTheRunValue()
         Save("Page0", "StartUp", True)
         Save("Page0", "DelayStartUp", 0)
-        Dim M As Monitor = Started()
+        Dim M As Monitor = Start()
         Assert.That(WaitFor(M, Function() Environment.CommandLine.TrimEnd().Equals(RunValue())))
         M.Opt.DelayStartUp = 5
         OnUI(M, Sub() M.ApplyOptions())
@@ -225,13 +225,6 @@ Imports Traffic_Monitor
         Assert.That(WaitFor(M, Function() RunValue() Is Nothing))
         Quit(M)
     End Sub
-
-    ' Under Mono the window can show before Monitor_Load has come to the scan timer: waits for it.
-    Private Function Started() As Monitor
-        Dim M As Monitor = Start()
-        Assert.That(WaitFor(M, Function() Field(M, "ScanTimer") IsNot Nothing AndAlso CType(Field(M, "ScanTimer"), System.Windows.Forms.Timer).Enabled))
-        Return M
-    End Function
 
     ' Saves an option where SaveOptions puts it.
     Private Sub Save(ByVal Page As String, ByVal Key As String, ByVal Value As Object)
