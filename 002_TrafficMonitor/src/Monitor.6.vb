@@ -36,7 +36,7 @@ Partial Class Monitor
                     ' when traffic resumes.
                     If DelayHideWindow >= Opt.NUD11 AndAlso Me.Visible Then
                         IsWindowHideAutomaticaly = True
-                        Me.BeginInvoke(New MethodInvoker(AddressOf Me.Hide))
+                        Me.Hide()
                     End If
                 End If
             Else
@@ -45,7 +45,7 @@ Partial Class Monitor
                 If DelayHideNIPlaceGraph > 0 Then DelayHideNIPlaceGraph -= 1
                 If IsWindowHideAutomaticaly Then
                     DelayHideWindow = 0
-                    Me.BeginInvoke(New MethodInvoker(AddressOf Me.Show))
+                    Me.Show()
                 End If
             End If
             NI_SaveCST_CV1 = Counter_DL

@@ -398,16 +398,17 @@ Partial Class Monitor
 
     'КОД, РАБОТАЮЩИЙ В ПОТОКЕ:
     Private Sub RefreshNI_Thread()
+        ' The counters are read here; the tray and the window are changed on the window's own thread.
         While True
             If Not InterfacesIsNothing Then
                 Try
                     ' A failure in NextValue is ignored, and the icon keeps its last state until
                     ' the next pass.
-                    SetNotifyIcon(Counter_DL.NextValue, Counter_UL.NextValue)
+                    Invoke(New Action(Of Long, Long)(AddressOf SetNotifyIcon), Convert.ToInt64(Counter_DL.NextValue), Convert.ToInt64(Counter_UL.NextValue))
                 Catch ex As Exception
                 End Try
             Else
-                SetNotifyIcon(0, 0)
+                Invoke(New Action(Of Long, Long)(AddressOf SetNotifyIcon), 0L, 0L)
             End If
             ' Only TimeRefresh values 0, 1 and 2 pause the loop, for 100, 300 and 500 ms.
             Select Case Opt.TimeRefresh
