@@ -309,19 +309,7 @@ Imports mmvLibrary.mmvContextMenu
                                          F.Show()
                                          Return F
                                      End Function)
-        ' Mono keeps the handler of every monitor this test process started, and each shows its dialog in turn.
-        Dim Dialogs As Integer, Log As String = Nothing
-        Do
-            Dim Dialog As Form = Nothing
-            If Not WaitFor(M, Function()
-                                  Dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Text.StartsWith("Bug report from TrafficMonitor v"))
-                                  Return Dialog IsNot Nothing
-                              End Function, If(Dialogs = 0, 8, 2)) Then Exit Do
-            If Log Is Nothing Then Log = File.ReadAllText(Path.Combine(Folder, "Error.log"))
-            OnUI(Dialog, Sub() Dialog.Controls.OfType(Of Button)().Single(Function(B) B.DialogResult = DialogResult.Ignore).PerformClick())
-            WaitFor(M, Function() Dialog.IsDisposed)
-            Dialogs += 1
-        Loop
+        Dim Dialogs As Integer, Log As String = IgnoreBugDialogs(M, Dialogs)
         Dim Running As Boolean = OnUI(M, Function() M.Visible)
         OnUI(M, Sub() Faulty.Close())
         Quit(M)
@@ -329,6 +317,48 @@ Imports mmvLibrary.mmvContextMenu
         StringAssert.Contains("InvalidOperationException: menus test fault", Log)
         Assert.That(Running)
     End Sub
+
+    ' M19: an exception from F3 and from a clicked menu item (run after the click) reaches the same handler.
+    <Test()> Public Sub KeyAndMenuItemExceptionsShowTheBugDialog()
+        Dim M As Monitor = Start()
+        Dim CM As ContextMenu = CType(Field(M, "CM"), ContextMenu)
+        ' Beyond its control's maximum, so that showing the options throws.
+        M.Opt.NUD7 = 30
+        Dim Logs As New List(Of String), Dialogs As Integer
+        M.BeginInvoke(New Action(Sub() M.PreProcessMessage(Message.Create(M.Handle, &H100, New IntPtr(Keys.F3), IntPtr.Zero))))
+        Logs.Add(IgnoreBugDialogs(M, Dialogs))
+        File.Delete(Path.Combine(Folder, "Error.log"))
+        M.BeginInvoke(New Action(Sub()
+                                     ' The failed ShowOptions left its item disabled.
+                                     CM.MenuItems.Items(7).Enabled = True
+                                     CM.Show(M, Point.Empty)
+                                     Invoke(CM, "MouseReleased", CType(Field(CM, "Rects"), List(Of Rectangle))(7).Top + 1)
+                                 End Sub))
+        Logs.Add(IgnoreBugDialogs(M, Dialogs))
+        Dim Running As Boolean = OnUI(M, Function() M.Visible)
+        Quit(M)
+        Assert.That(Logs.Select(Function(L) If(L, "no dialog")), Has.All.Contains("ArgumentOutOfRangeException"))
+        Assert.That(Running)
+    End Sub
+
+    ' Mono keeps the handler of every monitor this test process started, and each shows its dialog in turn: Ignore in
+    ' each; answers Error.log as the first dialog found it, and counts the dialogs.
+    Private Shared Function IgnoreBugDialogs(ByVal M As Monitor, ByRef Dialogs As Integer) As String
+        Dim Log As String = Nothing, Found As Integer
+        Do
+            Dim Dialog As Form = Nothing
+            If Not WaitFor(M, Function()
+                                  Dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Text.StartsWith("Bug report from TrafficMonitor v"))
+                                  Return Dialog IsNot Nothing
+                              End Function, If(Found = 0, 8, 2)) Then Exit Do
+            If Log Is Nothing Then Log = File.ReadAllText(Path.Combine(Folder, "Error.log"))
+            OnUI(Dialog, Sub() Dialog.Controls.OfType(Of Button)().Single(Function(B) B.DialogResult = DialogResult.Ignore).PerformClick())
+            WaitFor(M, Function() Dialog.IsDisposed)
+            Found += 1
+        Loop
+        Dialogs += Found
+        Return Log
+    End Function
 
     ' Pops the menu up, so its Popup handler runs, and picks the item as a click on it does.
     Private Shared Sub Pick(ByVal M As Monitor, ByVal Menu As ContextMenu, ByVal Index As Integer)

@@ -54,7 +54,7 @@ Friend Module MonitorHost
 
     ' Removes what earlier runs wrote beside the program, so it starts as on a new machine.
     Friend Sub CleanFolder()
-        For Each Name As String In New String() {"Config.xml", "ColorSchemes.xml", "Error.log", "MSG.log", "Report.dat", "CurrentTrafficValues.dat"}
+        For Each Name As String In New String() {"Config.xml", "Config.xml.bad", "ColorSchemes.xml", "Error.log", "MSG.log", "Report.dat", "CurrentTrafficValues.dat"}
             File.Delete(Path.Combine(Folder, Name))
         Next
     End Sub

@@ -30,6 +30,28 @@ Imports Traffic_Monitor
         Quit(M)
     End Sub
 
+    ' M1: a damaged Config.xml gets the message once and is put aside; the monitor starts from the default values.
+    <Test()> Public Sub DamagedConfigStartsFromDefaults()
+        File.WriteAllText(Path.Combine(Folder, "Config.xml"), "<?xml version=""1.0""?><Traffic_Monitor_ConfigFile><Namespace Name=""Page0""><Section Name=""Page0""><Value Key=""NUD7"">5</Value></Section></Namespace><Section Name=""Pa")
+        Dim Boxes As New List(Of Form)
+        Dim Closer As New Threading.Thread(Sub()
+                                               Do While Application.OpenForms.OfType(Of Monitor)().Count() = 0
+                                                   Dim Box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.GetType().Name.Contains("MessageBox") AndAlso Not Boxes.Contains(F))
+                                                   If Box IsNot Nothing AndAlso Box.IsHandleCreated Then Boxes.Add(Box) : OnUI(Box, Sub() Box.Close())
+                                                   Threading.Thread.Sleep(200)
+                                               Loop
+                                           End Sub) With {.IsBackground = True}
+        Closer.Start()
+        Dim M As Monitor = Start()
+        Closer.Join()
+        Dim NUD7 As Integer = M.Opt.NUD7
+        Quit(M)
+        Assert.That(Boxes.Count, [Is].EqualTo(1))
+        Assert.That(NUD7, [Is].EqualTo(2))
+        StringAssert.StartsWith("<?xml", File.ReadAllText(Path.Combine(Folder, "Config.xml.bad")))
+        StringAssert.Contains("IsDamaged", File.ReadAllText(Path.Combine(Folder, "Config.xml")))
+    End Sub
+
     ' GetValueString: bytes show in KB below a million and MB above, bits in Kbit, volumes in the LU_Type unit;
     ' CB6 chooses between the value alone, value and unit, and the short name before it.
     <Test()> Public Sub ValueTextFollowsUnitsAndFormat()

@@ -92,6 +92,27 @@ Imports Traffic_Monitor
         Assert.That(Back, [Is].EqualTo(New Object() {False, 33, 1, False, 5000, True, 2, 40, 2, 1, Color.Red.ToArgb()}))
     End Sub
 
+    ' M9: on a first start Apply also stores the language, which renews the dialog's texts: the scheme chosen for an
+    ' alert stays chosen, on its page and through the next OK.
+    <Test()> Public Sub AlertSchemeAndPageSurviveApply()
+        Dim M As Monitor = Start()
+        Dim F As OptionsForm = Open(M)
+        Dim Shown As Object() = OnUI(M, Function()
+                                            M.ColorScheme_AddOrReplace("Mine", New Monitor.ColorSchemeClass())
+                                            Page(F, 4) : F.ComboBox14.SelectedIndex = 3
+                                            Invoke(F, "UpdateSchemes", "Mine")
+                                            F.Button5.PerformClick()
+                                            Return New Object() {F.ComboBox15.Text, F.Panel9.Visible, M.Opt.WM_ColorSchemes(3)}
+                                        End Function)
+        OnUI(M, Sub() F.Button2.PerformClick())
+        WaitClosed(M)
+        Dim Kept As String = M.Opt.WM_ColorSchemes(3)
+        Quit(M)
+        Assert.That(Shown, [Is].EqualTo(New Object() {"Mine", True, "Mine"}))
+        Assert.That(Kept, [Is].EqualTo("Mine"))
+        StringAssert.Contains("<Value Key=""ColorSchemes3"">Mine</Value>", File.ReadAllText(Path.Combine(Folder, "Config.xml")))
+    End Sub
+
     ' Cancel closes the dialog and leaves the options as they were.
     <Test()> Public Sub CancelDiscards()
         Dim M As Monitor = Start()

@@ -166,6 +166,23 @@ Imports Traffic_Monitor
         Quit(M)
     End Sub
 
+    ' M14: watching turned on in the options takes effect at once: a 20158 entry connects; turned off, one changes nothing.
+    <Test()> Public Sub RemoteWatchingFollowsAppliedOption()
+        Dim M As Monitor = Start()
+        Dim Watch As Action(Of Boolean) = Sub(Enabled) OnUI(M, Sub()
+                                                                M.Opt.RO_Enabled = Enabled
+                                                                M.ApplyOptions()
+                                                            End Sub)
+        Watch(True)
+        EventLog.WriteEntry("RemoteAccess", "connected", EventLogEntryType.Information, 20158)
+        Assert.That(WaitFor(M, Function() CBool(Field(M, "RemoteConnected"))))
+        Watch(False)
+        EventLog.WriteEntry("RemoteAccess", "connected", EventLogEntryType.Information, 20158)
+        Threading.Thread.Sleep(1500)
+        Assert.That(CBool(Field(M, "RemoteConnected")), [Is].False)
+        Quit(M)
+    End Sub
+
     ' EF: on connect it saves both values, turns off only the chosen one and erases the chosen counters; on disconnect
     ' with restore it brings back what was saved, without it turns both on; the timer stops only with both its erase
     ' and stop options.

@@ -73,6 +73,7 @@ Partial Friend Class Monitor
         RegKey.Close()
 
         If Not Opt.RO_Enabled Then RemoteConnected = False
+        sysEL.EnableRaisingEvents = Opt.RO_Enabled
 
         If Opt.UseAlphaWindow Then
             ' NUD10 is a transparency percent: 30 gives an opacity of 0.7.

@@ -319,6 +319,7 @@ Partial Friend Class Monitor
             XMLres.Save()
             SP = New SplashScreen
             SP.Show()
+            SP.Refresh()
         End If
 
         ' A second copy is refused only when CheckCountCopyPrograms is on (the default is True).

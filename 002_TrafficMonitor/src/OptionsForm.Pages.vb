@@ -108,6 +108,8 @@ Partial Friend Class OptionsForm
     ''' <summary> Reads every page back into the options (the reverse of ShowOptions), does what the reset buttons
     ''' asked for, then saves and applies the options at once. </summary>
     Private Sub ApplyChanges()
+        ' A new language rebuilds the tree, which selects another page.
+        Dim Page As Object = PageTag
         With refMonitor.Opt
             .StartUp = CheckBox3.Checked
             .ShowHelpInf = CheckBox7.Checked
@@ -241,7 +243,8 @@ Partial Friend Class OptionsForm
             If CheckBox51.Checked <> .SI(-1) Then .SI(If(CheckBox51.Checked, 1, 0))
             If CheckBox52.Checked <> .SF(-1) Then .SF(If(CheckBox52.Checked, 1, 0))
             ' Does nothing for the language in use; a new one also renews the texts of this dialog.
-            If ComboBoxEx2.SelectedIndex >= 0 Then .ChangeLanguage(ComboBoxEx2.Text)
+            ' Its renewed ComboBox15 shows the default scheme: the alerts' schemes are shown again as they were applied.
+            If ComboBoxEx2.SelectedIndex >= 0 AndAlso .ChangeLanguage(ComboBoxEx2.Text) Then Array.Copy(.Opt.WM_ColorSchemes, WM_ColorSchemes, 14) : SetMessagesOptions()
             .SaveOptions()
             If EraseAllMessages Then
                 ' Without their node in Config.xml, LoadOptions gives every alert its first settings.
@@ -265,7 +268,7 @@ Partial Friend Class OptionsForm
         CreateListBox1()
         CreateColorsOptions()
         SetTextInButton13()
-        If TreeView1.SelectedNode Is Nothing Then SelectPage(PageTag)
+        SelectPage(Page)
         Button5.Enabled = False
     End Sub
 

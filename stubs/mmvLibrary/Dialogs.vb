@@ -45,16 +45,17 @@ Namespace mmvLibrary.Dialogs
             Me.MaximizeBox = False
             Me.MinimizeBox = False
             Me.StartPosition = FormStartPosition.CenterScreen
-            Me.ClientSize = New Size(400, 360)
             Dim Body As New Label
-            Body.SetBounds(12, 12, 376, 300)
             Body.Text = Name & vbCrLf & Description & vbCrLf & vbCrLf & Text4 & vbCrLf & Text5 & vbCrLf & vbCrLf & _
                         Author & vbCrLf & Version & "  (" & BuildDate & ")" & vbCrLf & EMail & vbCrLf & Site & vbCrLf & vbCrLf & Credits
+            ' The window grows to the height of all its texts.
+            Body.SetBounds(12, 12, 376, TextRenderer.MeasureText(Body.Text, Body.Font, New Size(376, 0), TextFormatFlags.WordBreak).Height + 8)
+            Me.ClientSize = New Size(400, Body.Bottom + 48)
             Controls.Add(Body)
             Dim OK As New Button
             OK.Text = "OK"
             OK.DialogResult = DialogResult.OK
-            OK.SetBounds(310, 324, 78, 26)
+            OK.SetBounds(310, Body.Bottom + 12, 78, 26)
             AddHandler OK.Click, Sub() Close()
             Controls.Add(OK)
             AcceptButton = OK

@@ -24,12 +24,19 @@ Namespace mmvLibrary.HelperClasses
             Folder = DirPath
         End Sub
 
-        ' Opens <folder>\<Name>.xml, or starts an empty one when the file is missing. A damaged file throws.
+        ' Opens <folder>\<Name>.xml, or starts an empty one when the file is missing. A damaged file is moved
+        ' aside to <Name>.xml.bad and throws, so that the caller's next Create starts from the default values.
         Public Sub Create(ByVal Name As String, ByVal RootName As String, ByVal Comment As String, ByVal Flag As Boolean)
             Dim Node As New XMLResourceNode(Me)
             If File.Exists(FileOf(Name)) Then
                 Dim Doc As New XmlDocument
-                Doc.Load(FileOf(Name))
+                Try
+                    Doc.Load(FileOf(Name))
+                Catch ex As XmlException
+                    File.Copy(FileOf(Name), FileOf(Name) & ".bad", True)
+                    File.Delete(FileOf(Name))
+                    Throw
+                End Try
                 Node.Read(Doc.DocumentElement)
             End If
             Roots(Name) = Node

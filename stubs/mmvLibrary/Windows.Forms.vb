@@ -97,6 +97,17 @@ Namespace mmvLibrary.Windows.Forms
             MyBase.OnMouseLeave(e)
         End Sub
 
+        ' Mono runs a key's ProcessDialogKey outside its message loop's exception handler, where an exception
+        ' ends the process: it is handed to Application.ThreadException, as Windows' message loop does.
+        Public Overrides Function PreProcessMessage(ByRef msg As Message) As Boolean
+            Try
+                Return MyBase.PreProcessMessage(msg)
+            Catch ex As Exception
+                Application.OnThreadException(ex)
+                Return True
+            End Try
+        End Function
+
     End Class
 
     ''' <summary>

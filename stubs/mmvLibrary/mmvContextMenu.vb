@@ -363,12 +363,18 @@ Namespace mmvLibrary.mmvContextMenu
         End Sub
 
         ' A check item toggles first; the menu chain closes, then the item's handler and SelectedItem run.
+        ' Mono keeps an exception of a call run by BeginInvoke in its async result, so it is handed to
+        ' Application.ThreadException here, as Windows' message loop does.
         Private Sub PerformClick(ByVal MI As MenuItem)
-            If MI.IsCheckItem Then MI.Checked = Not MI.Checked
-            LastClickIndex = MI.Index
-            Root().Close()
-            If MI.OnClick IsNot Nothing Then MI.OnClick.Invoke(MI, EventArgs.Empty)
-            RaiseEvent SelectedItem(Me, MI)
+            Try
+                If MI.IsCheckItem Then MI.Checked = Not MI.Checked
+                LastClickIndex = MI.Index
+                Root().Close()
+                If MI.OnClick IsNot Nothing Then MI.OnClick.Invoke(MI, EventArgs.Empty)
+                RaiseEvent SelectedItem(Me, MI)
+            Catch ex As Exception
+                Application.OnThreadException(ex)
+            End Try
         End Sub
 
         Private Function Root() As ContextMenu
