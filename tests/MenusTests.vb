@@ -129,6 +129,39 @@ Imports mmvLibrary.mmvContextMenu
         Assert.That(R, [Is].EqualTo(New Object() {True, Monitor.Res.GetString("30", "NAMES_COUNTERS"), False, True, 8, True, 8}))
     End Sub
 
+    ' M5: a text colour chosen from a label's Colours submenu is kept in the options, so the next ApplyOptions and
+    ' save keep it.
+    <Test()> Public Sub LabelMenuColourIsKeptInTheOptions()
+        Dim M As Monitor = Start()
+        Dim L As SpecLabel = M.Label(1)
+        Dim At As New MouseEventArgs(MouseButtons.Right, 1, L._Left + 2, L._Top + 2, 0)
+        OnUI(M, Sub()
+                    Invoke(L, "Control_MouseMove", M, At)
+                    Invoke(M, "Monitor_MouseDown", M, At)
+                    Invoke(L, "Control_MouseUp", M, At)
+                    Invoke(Field(L, "CM2"), "OpenSubMenu", 31)
+                End Sub)
+        Dim CM_Color As ContextMenu = CType(Field(L, "CM_Color"), ContextMenu)
+        Dim Picked As IAsyncResult = M.BeginInvoke(New Action(Sub() Invoke(CM_Color, "PerformClick", CM_Color.MenuItems.Items(1))))
+        Dim Dialog As Form = Nothing
+        Assert.That(WaitFor(M, Function()
+                                   Dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.GetType().Name = "DialogForm")
+                                   Return Dialog IsNot Nothing
+                               End Function))
+        OnUI(Dialog, Sub()
+                         Dim CD As Object = Field(Dialog, "owner")
+                         Invoke(CD, "UpdateControls", Color.Red)
+                         CType(Field(CD, "okButton"), Button).PerformClick()
+                     End Sub)
+        M.EndInvoke(Picked)
+        Dim Kept As Integer() = OnUI(M, Function()
+                                            M.ApplyOptions()
+                                            Return New Integer() {M.Opt.Colors(23).ToArgb(), L.ForeColor.ToArgb()}
+                                        End Function)
+        Quit(M)
+        Assert.That(Kept, [Is].EqualTo(New Integer() {Color.Red.ToArgb(), Color.Red.ToArgb()}))
+    End Sub
+
     ' M6: resting on the window opens the panel after the delay at the cursor; it follows the row under the cursor,
     ' a right click in the marker column marks that row, and leaving closes it.
     <Test()> Public Sub InfoPanelOpensFollowsAndCloses()
@@ -227,6 +260,19 @@ Imports mmvLibrary.mmvContextMenu
                                     End Function)
         Quit(M)
         Assert.That(R, [Is].EqualTo(New Object() {0, 0.8, False, True, False, True, False, True}))
+    End Sub
+
+    ' M16: a saved window wider than the screen starts fitted inside the magnetic border.
+    <Test()> Public Sub WideSavedWindowStartsFitted()
+        Dim Area As Rectangle = Screen.PrimaryScreen.WorkingArea
+        Dim XML As New mmvLibrary.HelperClasses.XMLResource(Folder)
+        XML.Create("Config", "Traffic_Monitor_ConfigFile", "", False)
+        XML.MainNode.SetValue("Form", "Width", Area.Width + 20)
+        XML.Save()
+        Dim M As Monitor = Start()
+        Dim Place As Rectangle = OnUI(M, Function() M.Bounds)
+        Quit(M)
+        Assert.That(Place, [Is].EqualTo(New Rectangle(0, 0, Area.Width - (10 + 2) * 2 - 2, 74)))
     End Sub
 
     ' M16 escape from the mouse: the window jumps to the other half, hides, or turns transparent on enter, and is

@@ -142,4 +142,31 @@ Imports Traffic_Monitor
         Assert.That(Shown, [Is].EqualTo(New Boolean() {False, True}))
     End Sub
 
+    ' M3: with both tray icons set to "do not show", the first is forced on and shown.
+    <Test()> Public Sub BothTrayIconsOffStillShowTheFirst()
+        Dim M As Monitor = Start()
+        Dim Shown As Boolean() = OnUI(M, Function()
+                                             M.Opt.NI_CST = 0 : M.Opt.NI_ICT = 0
+                                             M.ApplyOptions()
+                                             Return New Boolean() {M.Opt.NI_CST = 1, M.NotifyIcon1.Visible, M.NotifyIcon2.Visible}
+                                         End Function)
+        Quit(M)
+        Assert.That(Shown, [Is].EqualTo(New Boolean() {True, True, False}))
+    End Sub
+
+    ' M2: the graph-only view lays its graph over the whole window when chosen, and again after a resize.
+    <Test()> Public Sub GraphOnlyViewFillsTheWindow()
+        Dim M As Monitor = Start()
+        Dim Rects As Rectangle() = OnUI(M, Function()
+                                               M.Opt.ViewGWindow = 0
+                                               M.CalculateHeightFont()
+                                               Dim Chosen As Rectangle = CType(Field(M, "rectLabelMiddle"), Rectangle)
+                                               M.Width += 40
+                                               Return New Rectangle() {Chosen, New Rectangle(2, 2, M.Width - 45, M.Height - 5), CType(Field(M, "rectLabelMiddle"), Rectangle), New Rectangle(2, 2, M.Width - 5, M.Height - 5)}
+                                           End Function)
+        Quit(M)
+        Assert.That(Rects(0), [Is].EqualTo(Rects(1)))
+        Assert.That(Rects(2), [Is].EqualTo(Rects(3)))
+    End Sub
+
 End Class

@@ -289,6 +289,8 @@ Partial Class Monitor
                 ' Without saved values the window opens at 0,0 with a size of 217 by 74.
                 Me.Left = XMLres.MainNode.GetValue(str, "Left", 0)
                 Me.Top = XMLres.MainNode.GetValue(str, "Top", 0)
+                ' Monitor_Resize caps the size by NUD12, read here before LoadOptions.
+                Opt.NUD12 = XMLres.MainNode.NamespaceNode("Page3").GetValue("Page3", "NUD12", 10)
                 Me.Width = XMLres.MainNode.GetValue(str, "Width", 217)
                 Me.Height = XMLres.MainNode.GetValue(str, "Height", 74)
 
@@ -382,6 +384,8 @@ Partial Class Monitor
         ' the form has closed.
         RefreshNI.IsBackground = False
         RefreshNI.Name = "Traffic_Monitor_Refresh_NI_100or300or500ms"
+        ' The tray icons' windows are made here, on the window's thread, which gets their mouse events.
+        SetNotifyIcon(0, 0)
         RefreshNI.Start()
 
         ' The splash screen closes only after the counters, timers and both threads have been

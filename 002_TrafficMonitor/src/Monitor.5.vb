@@ -122,6 +122,8 @@ Partial Friend Class Monitor
             Me.AllowResizeWindow = False
         End If
 
+        ' This forces at least one icon setting to be non-zero, before visibility is decided below.
+        If Opt.NI_CST = 0 AndAlso Opt.NI_ICT = 0 Then Opt.NI_CST = 1
         'Change visible property NI1 & NI2
         If Opt.NI_CST > 0 Then
             NotifyIcon1.Visible = True
@@ -133,9 +135,6 @@ Partial Friend Class Monitor
         Else
             NotifyIcon2.Visible = False
         End If
-        ' This forces at least one icon setting to be non-zero. Visibility above was decided
-        ' from the values before this reset.
-        If Opt.NI_CST = 0 AndAlso Opt.NI_ICT = 0 Then Opt.NI_CST = 1
 
         If Not Opt.HideAtIdleTimes Then DelayHideWindow = 0
 

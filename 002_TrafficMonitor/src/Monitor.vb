@@ -432,6 +432,7 @@ Partial Friend Class Monitor
                     tempInt -= 1
                 Loop
             End If
+        Else : CreateRectangles()
         End If
 
 3:      NotResizeForm = False

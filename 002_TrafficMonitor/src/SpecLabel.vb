@@ -312,6 +312,7 @@ Class SpecLabel
         ' Cancel leaves the colour unchanged and Button5 untouched.
         If CD.ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
         If refMonitor.OptForm Is Nothing Then
+            refMonitor.Opt.Colors(18 + refMonitor.SelectedLabelIndex) = CD.Color
             refMonitor.Label(refMonitor.SelectedLabelIndex).BackColor = CD.Color
         Else
             refMonitor.OptForm.Button5.Enabled = True
@@ -332,6 +333,7 @@ Class SpecLabel
         End With
         If CD.ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
         If refMonitor.OptForm Is Nothing Then
+            refMonitor.Opt.Colors(22 + refMonitor.SelectedLabelIndex) = CD.Color
             refMonitor.Label(refMonitor.SelectedLabelIndex).ForeColor = CD.Color
         Else
             refMonitor.OptForm.Button5.Enabled = True
