@@ -325,10 +325,10 @@ Imports mmvLibrary.mmvContextMenu
                                         Return New Object() {CM.MenuItems.Items(0).Text, M.ChangeLanguage("German")}
                                     End Function)
         Dim Saved As String = File.ReadAllText(Path.Combine(Folder, "Config.xml"))
-        M.BeginInvoke(New Action(Sub()
-                                     Fast.Show(M, Point.Empty) : Fast.Close()
-                                     Pick(M, Languages, Index("Foobar"))
-                                 End Sub))
+        Dim Refused As IAsyncResult = M.BeginInvoke(New Action(Sub()
+                                                                   Fast.Show(M, Point.Empty) : Fast.Close()
+                                                                   Pick(M, Languages, Index("Foobar"))
+                                                               End Sub))
         Dim Box As Form = Nothing
         Assert.That(WaitFor(M, Function()
                                    Box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.GetType().Name.Contains("MessageBox"))
@@ -336,6 +336,8 @@ Imports mmvLibrary.mmvContextMenu
                                End Function))
         Dim Message As String = OnUI(Box, Function() String.Join("|", Box.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(F) F.FieldType Is GetType(String)).Select(Function(F) CStr(F.GetValue(Box)))))
         OnUI(Box, Sub() Box.Close())
+        ' Its loop must end first: a window closed inside it leaves the monitor's own loop running.
+        M.EndInvoke(Refused)
         Dim After As String = OnUI(M, Function() CStr(M.GetSelectedLanguageName(Nothing)) & "|" & CM.MenuItems.Items(0).Text)
         Quit(M)
         Assert.That(R, [Is].EqualTo(New Object() {"Zähler zurücksetzen", True}))
