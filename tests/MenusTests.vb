@@ -181,6 +181,9 @@ Imports mmvLibrary.mmvContextMenu
                                         Dim Row As Integer = CInt(Field(M, "InfTipCursorIndex"))
                                         Invoke(M, "InfTip_MouseUp", Panel, New MouseEventArgs(MouseButtons.Right, 1, 30, Y, 0))
                                         Dim Marked As Boolean = M.MarkerBits(8) <> Mark
+                                        ' The hover timer ticking again while the panel is open opens no second one.
+                                        Invoke(M, "InfTip_Timer_Elapsed", M, EventArgs.Empty)
+                                        Marked = Marked AndAlso Field(M, "InfTip") Is Panel
                                         Dim Place As Boolean = Panel.GetControl().Visible AndAlso Panel.Width = 332
                                         M.ToolTip.Close()
                                         Invoke(M, "InfTip_MouseLeave", Panel, EventArgs.Empty)

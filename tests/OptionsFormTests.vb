@@ -128,6 +128,22 @@ Imports Traffic_Monitor
         Quit(M)
     End Sub
 
+    ' The interface list made again with fewer interfaces than the chosen place chooses the first one.
+    <Test()> Public Sub ShorterInterfaceListChoosesTheFirst()
+        Dim M As Monitor = Start()
+        Dim F As OptionsForm = Open(M)
+        Dim Chosen As Object = OnUI(M, Function()
+                                           M.AllInterfacesName = New String() {"a", "b", "c"}
+                                           Invoke(M, "CreateItemsInCB10")
+                                           F.ComboBox10.SelectedIndex = 2
+                                           M.AllInterfacesName = New String() {"a"}
+                                           Invoke(M, "CreateItemsInCB10")
+                                           Return F.ComboBox10.SelectedItem
+                                       End Function)
+        Close(M, F)
+        Assert.That(Chosen, [Is].EqualTo("a"))
+    End Sub
+
     ' Each tree node shows its own page under its path; choosing pages, alert events or colour groups changes nothing,
     ' so Apply stays off. A value, the flagged events, and the reset buttons turn it on; Apply turns it off again.
     <Test()> Public Sub PagesShowAndApplyFollowsChanges()

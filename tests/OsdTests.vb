@@ -115,4 +115,34 @@ Imports Traffic_Monitor
         Assert.That(Shown(2), [Is].EqualTo(Color.Empty))
     End Sub
 
+    ' A row's "..." button whose colour dialog is cancelled leaves every row's colour as it was, also after a click on
+    ' the next row (which puts the flashed row's colour back).
+    <Test()> Public Sub CancelledPickKeepsTheRowColours()
+        Dim M As Monitor = Start()
+        Dim Designer As ColorDesigner = OnUI(M, Function() New ColorDesigner(M, "Night"))
+        Dim Colors As Color() = CType(Field(Designer, "Colors"), Color())
+        Dim Before As Color() = CType(Colors.Clone(), Color())
+        OnUI(M, Sub()
+                    Designer.Show()
+                    Invoke(Designer, "ColorDesigner_MouseUp", Designer, New MouseEventArgs(MouseButtons.Left, 1, 10, 145, 0))
+                End Sub)
+        ' The flash of row 0 ends after six ticks of 80 ms.
+        Threading.Thread.Sleep(1500)
+        OnUI(M, Sub()
+                    Dim Cancel As New Timer With {.Interval = 300}
+                    AddHandler Cancel.Tick, Sub()
+                                                For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                                    If F IsNot Designer AndAlso F IsNot M Then F.Close() : Cancel.Stop()
+                                                Next
+                                            End Sub
+                    Cancel.Start()
+                    Designer.Button10.PerformClick()
+                    Invoke(Designer, "ColorDesigner_MouseUp", Designer, New MouseEventArgs(MouseButtons.Left, 1, 10, 140 + 8 * 24 + 5, 0))
+                End Sub)
+        Threading.Thread.Sleep(1500)
+        OnUI(M, Sub() Designer.Close())
+        Quit(M)
+        Assert.That(Colors, [Is].EqualTo(Before))
+    End Sub
+
 End Class

@@ -17,6 +17,9 @@ Public Class main
     <STAThread()> Public Shared Sub Main()
 
         AddHandler Application.ThreadException, AddressOf ThreadException
+        ' No message loop runs here, so errors of Main and of the worker thread reach the same handler
+        ' through the application domain.
+        AddHandler AppDomain.CurrentDomain.UnhandledException, Sub(sender, e) ThreadException(sender, New Threading.ThreadExceptionEventArgs(CType(e.ExceptionObject, Exception)))
 
         ' The log is created before the configuration is read, because a failed read writes to it.
         Log = New mmvLibrary.HelperClasses.EventLog(Application.StartupPath & "\Error.log")

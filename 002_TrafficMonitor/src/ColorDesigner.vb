@@ -216,6 +216,8 @@ Public Class ColorDesigner
         Dim newCSC As New Monitor.ColorSchemeClass
         ' Hand over a separate array so later edits here do not alter the saved scheme.
         Array.Copy(Colors, newCSC.Colors, Colors.Length)
+        ' A flash on its Transparent tick saves the row's real colour.
+        If FlashTimer.Enabled AndAlso FlashIndex Mod 2 = 1 Then newCSC.Colors(SelectedIndex) = SaveColor
         refMonitor.ColorScheme_AddOrReplace(refColorSchemeName, newCSC)
         Button2.Enabled = False
         ' OK saves and closes. Save only saves and stays disabled until the next colour change.
@@ -262,8 +264,11 @@ Public Class ColorDesigner
     Private Sub Button5_6_7_8_9_10_11_12_13_14_15_16_17_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button5.Click, Button6.Click, Button7.Click, Button8.Click, _
 Button9.Click, Button10.Click, Button11.Click, Button12.Click, Button13.Click, Button14.Click, _
 Button15.Click, Button16.Click, Button17.Click
-        ' Each "..." button's Tag, "0" to "12", is the index of its row.
+        ' Each "..." button's Tag, "0" to "12", is the index of its row. As on a row click, the
+        ' previous row gets its real colour back first, and SaveColor then holds the new row's.
+        Colors(SelectedIndex) = SaveColor
         SelectedIndex = CInt(DirectCast(sender, Button).Tag)
+        SaveColor = Colors(SelectedIndex)
         Me.Invalidate()
 
         Dim cd As New ColorDialog
@@ -282,6 +287,7 @@ Button15.Click, Button16.Click, Button17.Click
             SetSB_ButtonsColors()
             Button2.Enabled = True
         End If
+        cd.Dispose()
         Me.Invalidate()
     End Sub
 

@@ -45,7 +45,7 @@ START:
                 .AddRange(MNames)
             End If
         End With
-        If SelectIndex > OptForm.ComboBox15.SelectedIndex Then OptForm.ComboBox15.SelectedIndex = 0 Else OptForm.ComboBox15.SelectedIndex = SelectIndex
+        If SelectIndex > OptForm.ComboBox15.Items.Count - 1 Then OptForm.ComboBox15.SelectedIndex = 0 Else OptForm.ComboBox15.SelectedIndex = SelectIndex
     End Sub
     ''' <summary>
     ''' Returns Name when a scheme with exactly that name exists, otherwise "". With no schemes at

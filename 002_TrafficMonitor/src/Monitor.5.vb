@@ -36,7 +36,8 @@ Partial Friend Class Monitor
 
         If Opt.CheckCountCopyPrograms Then
             ' A named mutex is visible system-wide, so other processes can open it by this
-            ' name.
+            ' name. The one it replaces is closed first.
+            If Not Mutex Is Nothing Then Mutex.Close()
             Mutex = New Mutex(True, "Traffic_Monitor_Started")
         Else
             Mutex.Close()

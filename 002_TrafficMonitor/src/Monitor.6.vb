@@ -19,6 +19,7 @@ Partial Class Monitor
     Private Sub SetNotifyIcon(ByVal Counter_DL As Int64, ByVal Counter_UL As Int64)
 
         Try
+            If Not NI_PlaceGraph Is Nothing Then NI_PlaceGraph.Dispose()
             NI_PlaceGraph = System.Drawing.Graphics.FromImage(NI_Place)
 
             ' A zero previous sample leaves no baseline to compare against, so the DL gauge shows
@@ -443,12 +444,12 @@ Partial Class Monitor
                 ' only the UL row fits.
                 If rectLabelMiddle.Height > 28 Then
                     Value_DL = CV(6)
-                    ' Bytes are turned into kilo-units times 8. The second division tests the raw
-                    ' CV(6) value, not the converted one. Example: CV(6) = 2000 gives 15.625, then
-                    ' 0.0153.
+                    ' Bytes are turned into kilo-units times 8. As in the labels, a converted value
+                    ' above 999 goes one unit up. Example: CV(6) = 2000 gives 15.625, and 256000
+                    ' gives 2000, then 1.95.
                     If Opt.IsKbSet Then
                         Value_DL = Value_DL * 8 / 1024
-                        If CV(6) > 999 Then Value_DL /= 1024
+                        If Value_DL > 999 Then Value_DL /= 1024
                     Else
                         Value_DL /= 1024
                     End If
@@ -460,7 +461,7 @@ Partial Class Monitor
                     Value_UL = CV(5)
                     If Opt.IsKbSet Then
                         Value_UL = Value_UL * 8 / 1024
-                        If CV(5) > 999 Then Value_UL /= 1024
+                        If Value_UL > 999 Then Value_UL /= 1024
                     Else
                         Value_UL /= 1024
                     End If

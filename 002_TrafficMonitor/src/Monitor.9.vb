@@ -395,13 +395,13 @@ Partial Class Monitor
                             ' Five million kilobits becomes 5000000 / 1048576 ≈ 4.77 in the
                             ' largest unit.
                             If LocalCV > 999999 Then
-                                TypeValue = TypeNameValues(8) 'Показ. TypeName Мегабиты
+                                TypeValue = TypeNameValues(8) 'Показ. TypeName Гигабиты
                                 LocalCV /= 1048576
                             ElseIf LocalCV > 999 Then
-                                TypeValue = TypeNameValues(6) 'Показ. TypeName Кбиты
+                                TypeValue = TypeNameValues(6) 'Показ. TypeName Мегабиты
                                 LocalCV /= 1024
                             Else
-                                TypeValue = TypeNameValues(2) 'Показ. TypeName Биты
+                                TypeValue = TypeNameValues(2) 'Показ. TypeName Кбиты
                             End If
                         Else 'Байты
                             ' Values of 1,500,000 bytes and above show in MB as 1500000 / 1048576
@@ -563,6 +563,7 @@ Partial Class Monitor
         Dim HB As New HatchBrush(HatchStyle.Percent50, ToolTip.BorderColor, ToolTip.BackColor)
         Dim Pn As New Pen(HB, 2)
         e.Graphics.DrawRectangle(Pn, 1, 1, ToolTip.Width - 2, ToolTip.Height - 2)
+        Pn.Dispose() : HB.Dispose()
     End Sub
 
     ''' <summary>
@@ -804,7 +805,7 @@ CreationXML:
         Select Case state
             Case 0 : RK.SetValue("Display Inline Images", "no")
             Case 1 : RK.SetValue("Display Inline Images", "yes")
-            Case -1 : Return Convert.ToString(RK.GetValue("Display Inline Images", "no")) = "yes"
+            Case -1 : SI = Convert.ToString(RK.GetValue("Display Inline Images", "no")) = "yes"
         End Select
         RK.Close()
     End Function
@@ -817,12 +818,13 @@ CreationXML:
     ''' <remarks></remarks>
     Friend Function SF(ByVal state As Integer) As Boolean
         'Реестр >  ветка "LocalMachine" > ключ HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Internet Explorer\ActiveX Compatibility\{D27CDB6E-AE6D-11cf-96B8-444553540000}\Compatibility Flags > значение 1024
-        Dim RK As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Internet Explorer\ActiveX Compatibility\{D27CDB6E-AE6D-11cf-96B8-444553540000}")
+        ' A check (-1) opens the key read-only, so it needs no right to write under LocalMachine.
+        Dim RK As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Internet Explorer\ActiveX Compatibility\{D27CDB6E-AE6D-11cf-96B8-444553540000}", state <> -1)
         'Флеш анимация
         Select Case state
             Case 0 : RK.SetValue("Compatibility Flags", 1024)
             Case 1 : RK.SetValue("Compatibility Flags", 0)
-            Case -1 : Return Convert.ToInt32(RK.GetValue("Compatibility Flags")) = 0
+            Case -1 : SF = Convert.ToInt32(RK.GetValue("Compatibility Flags")) = 0
         End Select
         RK.Close()
     End Function

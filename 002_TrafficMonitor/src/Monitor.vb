@@ -418,7 +418,7 @@ Partial Friend Class Monitor
                 TextSize1.Width < Label(2)._Width - (Label(2)._Height * 2) OrElse _
                 TextSize2.Width >= Label(3)._Width - 2 OrElse _
                 TextSize2.Width < Label(3)._Width - (Label(3)._Height * 2) OrElse NotResizeForm Then
-                Else : GoTo 3
+                Else : GR.Dispose() : GoTo 3
                 End If
 
                 tempInt = Opt.MaxFontSize
@@ -432,6 +432,7 @@ Partial Friend Class Monitor
                     If TextSize1.Width < Label(2)._Width - 5 AndAlso TextSize2.Width < Label(3)._Width - 5 Then Exit Do
                     tempInt -= 1
                 Loop
+                GR.Dispose()
             End If
         Else : CreateRectangles()
         End If
@@ -470,7 +471,7 @@ Partial Friend Class Monitor
                     Label(1).Visible = False
                     Label(2).Visible = True
                     Label(3).Visible = True
-                    rectLabelDown = New Rectangle(2, Height \ 2 - rectLabelDown.Height \ 2, Width - 5, Label(3).Font.Height + 4)
+                    rectLabelDown = New Rectangle(2, Height \ 2 - (Label(3).Font.Height + 4) \ 2, Width - 5, Label(3).Font.Height + 4)
                     MinimumWindowHeight = rectLabelDown.Height + 4
                 Else
                     Label(0).Visible = True

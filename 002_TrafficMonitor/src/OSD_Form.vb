@@ -502,13 +502,14 @@ Class OSD_Form
         tempCD.Color = tempcColor
 
         ' Cancel keeps the old colour and applies nothing.
-        If tempCD.ShowDialog = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
+        If tempCD.ShowDialog = System.Windows.Forms.DialogResult.Cancel Then tempCD.Dispose() : Exit Sub
 
         Select Case e.Index
             Case 0 : refMonitor.Opt.Colors(68) = tempCD.Color
             Case 1 : refMonitor.Opt.Colors(69) = tempCD.Color
             Case 2 : refMonitor.Opt.Colors(70) = tempCD.Color
         End Select
+        tempCD.Dispose()
 
         refMonitor.ApplyOptions()
 

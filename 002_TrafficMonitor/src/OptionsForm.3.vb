@@ -256,12 +256,12 @@ Partial Friend Class OptionsForm
             .RestoreDirectory = True
             .Multiselect = False
             .InitialDirectory = TextBox1.Text
-            If .ShowDialog() = DialogResult.Cancel Then Return
+            If .ShowDialog() = DialogResult.Cancel Then .Dispose() : Return
             Button5.Enabled = True
 
             ' A file without the .wav extension is ignored, although Button5 has already been
             ' enabled.
-            If System.IO.Path.GetExtension(.FileName).ToLower <> ".wav" Then Return
+            If System.IO.Path.GetExtension(.FileName).ToLower <> ".wav" Then .Dispose() : Return
             TextBox1.Text = .FileName
             ' The path is stored for the sound currently selected in ComboBox14.
             WM_PathSounds(ComboBox14.SelectedIndex) = TextBox1.Text
@@ -440,7 +440,8 @@ Partial Friend Class OptionsForm
 
         If ListBox2.Items.Count > 0 Then
             ListBox2.SelectedIndex = 0
-            Button23.Enabled = True
+            ' As after each move, one counter always stays shown.
+            Button23.Enabled = ListBox2.Items.Count > 1
         Else : Button23.Enabled = False
         End If
 
@@ -464,7 +465,9 @@ Partial Friend Class OptionsForm
         ' font.
         If CType(sender, ListBox).Items.Count > 0 Then
             Dim SF As New System.Drawing.StringFormat
-            e.Graphics.DrawString(CType(CType(sender, ListBox).Items(e.Index), LB_Structure).CounterName, ListBox1.Font, New SolidBrush(e.ForeColor), New RectangleF(0, e.Bounds.Top, e.Bounds.Width, e.Bounds.Height), SF)
+            Dim SB As New SolidBrush(e.ForeColor)
+            e.Graphics.DrawString(CType(CType(sender, ListBox).Items(e.Index), LB_Structure).CounterName, ListBox1.Font, SB, New RectangleF(0, e.Bounds.Top, e.Bounds.Width, e.Bounds.Height), SF)
+            SB.Dispose() : SF.Dispose()
         End If
     End Sub
 
@@ -587,15 +590,21 @@ Partial Friend Class OptionsForm
                 CheckOSD_Icon()
             End If
         End With
+        opf.Dispose()
     End Sub
 
     Private Sub CheckOSD_Icon()
+        Dim OldImage As Image = OSD_Image
         If System.IO.File.Exists(TextBox2.Text) Then
             ' Both the chosen file and the built-in image 13 are scaled to 32×32 to fit the frame
             ' drawn in GroupBox22_Paint.
-            OSD_Image = New Bitmap(Image.FromFile(TextBox2.Text), 32, 32)
+            ' The scaled copy is kept, so the file is not held open.
+            Using FileImage As Image = Image.FromFile(TextBox2.Text)
+                OSD_Image = New Bitmap(FileImage, 32, 32)
+            End Using
         Else : OSD_Image = New Bitmap(refMonitor.GetImage(13), 32, 32)
         End If
+        If Not OldImage Is Nothing Then OldImage.Dispose()
         GroupBox22.Invalidate()
     End Sub
 

@@ -71,7 +71,8 @@ Public Class SpecButton
 
     Private Sub SpecButton_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
-        If IsFocused = False Then Exit Sub
+        ' A click needs both the press and the release on the button; any release ends the press.
+        If IsFocused = False OrElse IsPushed = False Then IsPushed = False : Invalidate() : Exit Sub
 
         IsPushed = False
         Invalidate()
@@ -97,6 +98,7 @@ Public Class SpecButton
             tempBrush = New SolidBrush(Color.FromArgb(100, _cBackColor))
 
             e.Graphics.FillRectangle(tempBrush, _Left, _Top, 18, 18)
+            tempBrush.Dispose()
         End If
 
 
@@ -112,6 +114,7 @@ Public Class SpecButton
 
         ' The -4/-3 offset fits the glyph into the 18x18 square.
         e.Graphics.DrawString(_Text, sFont, tempBrush, _Left - 4, _Top - 3)
+        tempBrush.Dispose()
         ' The host's Graphics is shared with its other Paint handlers, so smoothing is reset to
         ' stop antialiasing leaking into them.
         e.Graphics.SmoothingMode = SmoothingMode.Default

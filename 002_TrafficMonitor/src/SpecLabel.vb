@@ -46,6 +46,7 @@ Class SpecLabel
         AddHandler refControl.Paint, AddressOf Control_Paint
         AddHandler refControl.MouseMove, AddressOf Control_MouseMove
 
+        If Not _BorderPen Is Nothing Then _BorderPen.Dispose()
         _BorderPen = New Pen(Color.Black)
         _BorderPen.DashStyle = Drawing2D.DashStyle.Dash
 
@@ -201,6 +202,7 @@ Class SpecLabel
         End Get
         Set(ByVal Value As Color)
             _FocusableBorderColor = Value
+            If Not _BorderPen Is Nothing Then _BorderPen.Dispose()
             _BorderPen = New Pen(Value)
             _BorderPen.DashStyle = Drawing2D.DashStyle.Dash
         End Set
@@ -235,6 +237,7 @@ Class SpecLabel
         End Get
         Set(ByVal Value As Color)
             _ForeColor = Value
+            SBText.Dispose()
             SBText = New SolidBrush(Value)
             Me.Invalidate()
         End Set
@@ -281,6 +284,7 @@ Class SpecLabel
             ' The colour is stored as given, but the brush uses the options alpha. A later alpha
             ' change only shows after BackColor is set again.
             _BackColor = Value
+            SBBackColor.Dispose()
             SBBackColor = New SolidBrush(Color.FromArgb(refMonitor.Opt.AlphaBackColorInLabel, Value))
             Me.Invalidate()
         End Set
@@ -310,7 +314,7 @@ Class SpecLabel
             End If
         End With
         ' Cancel leaves the colour unchanged and Button5 untouched.
-        If CD.ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        If CD.ShowDialog = Windows.Forms.DialogResult.Cancel Then CD.Dispose() : Exit Sub
         If refMonitor.OptForm Is Nothing Then
             refMonitor.Opt.Colors(18 + refMonitor.SelectedLabelIndex) = CD.Color
             refMonitor.Label(refMonitor.SelectedLabelIndex).BackColor = CD.Color
@@ -318,6 +322,7 @@ Class SpecLabel
             refMonitor.OptForm.Button5.Enabled = True
             refMonitor.OptForm.SetBackColorInLabel(CD.Color)
         End If
+        CD.Dispose()
     End Sub
     Private Sub SetForeColorInLabel(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim CD As New ColorDialog
@@ -331,7 +336,7 @@ Class SpecLabel
                 .Color = refMonitor.OptForm.Label(refMonitor.SelectedLabelIndex).ForeColor
             End If
         End With
-        If CD.ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        If CD.ShowDialog = Windows.Forms.DialogResult.Cancel Then CD.Dispose() : Exit Sub
         If refMonitor.OptForm Is Nothing Then
             refMonitor.Opt.Colors(22 + refMonitor.SelectedLabelIndex) = CD.Color
             refMonitor.Label(refMonitor.SelectedLabelIndex).ForeColor = CD.Color
@@ -339,6 +344,7 @@ Class SpecLabel
             refMonitor.OptForm.Button5.Enabled = True
             refMonitor.OptForm.SetForeColorInLabel(CD.Color)
         End If
+        CD.Dispose()
     End Sub
     Private Sub CM_Color_OwnerDraw(ByVal sender As Object, ByVal e As mmvLibrary.mmvContextMenu.OwnerDraw)
         If e.OwnerDrawType = mmvLibrary.mmvContextMenu.OwnerDraw.OwnerDrawTypeEnum.MenuItem Then
