@@ -33,8 +33,7 @@ Friend Module MonitorHost
         While Not M.IsDisposed AndAlso Watch.Elapsed.TotalSeconds < 10
             Threading.Thread.Sleep(100)
         End While
-        ' ApplyOptions drops the mutex Main made without closing it; only its finalizer frees the name
-        ' for the next start in this process.
+        ' The next start in this process needs the single-copy mutex's name free: wait until it is.
         Dim CreatedNew As Boolean
         Do
             GC.Collect()
