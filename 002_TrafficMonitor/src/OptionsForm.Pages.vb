@@ -243,8 +243,7 @@ Partial Friend Class OptionsForm
             If CheckBox51.Checked <> .SI(-1) Then .SI(If(CheckBox51.Checked, 1, 0))
             If CheckBox52.Checked <> .SF(-1) Then .SF(If(CheckBox52.Checked, 1, 0))
             ' Does nothing for the language in use; a new one also renews the texts of this dialog.
-            ' Its renewed ComboBox15 shows the default scheme: the alerts' schemes are shown again as they were applied.
-            If ComboBoxEx2.SelectedIndex >= 0 AndAlso .ChangeLanguage(ComboBoxEx2.Text) Then Array.Copy(.Opt.WM_ColorSchemes, WM_ColorSchemes, 14) : SetMessagesOptions()
+            If ComboBoxEx2.SelectedIndex >= 0 Then .ChangeLanguage(ComboBoxEx2.Text)
             .SaveOptions()
             If EraseAllMessages Then
                 ' Without their node in Config.xml, LoadOptions gives every alert its first settings.
