@@ -1,6 +1,6 @@
 Partial Friend Class OptionsForm
 
-    ' The controls InitializeComponent (App.xaml.vb) creates that OptionsForm.Designer.vb does not declare.
+    ' The controls InitializeComponent (OptionsForm.InitializeComponent.vb) creates that OptionsForm.Designer.vb does not declare.
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents Button2 As System.Windows.Forms.Button
     Friend WithEvents Button4 As System.Windows.Forms.Button
