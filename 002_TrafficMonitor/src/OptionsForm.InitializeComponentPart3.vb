@@ -15,7 +15,7 @@ Partial Friend Class OptionsForm
         '
         'Button37
         '
-        Me.Button37.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Button37.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Button37.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Button37.Location = New System.Drawing.Point(441, 20)
         Me.Button37.Name = "Button37"
@@ -24,7 +24,7 @@ Partial Friend Class OptionsForm
         '
         'Button36
         '
-        Me.Button36.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Button36.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Button36.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Button36.Location = New System.Drawing.Point(360, 20)
         Me.Button36.Name = "Button36"
@@ -33,7 +33,7 @@ Partial Friend Class OptionsForm
         '
         'Button35
         '
-        Me.Button35.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Button35.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Button35.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Button35.Location = New System.Drawing.Point(226, 48)
         Me.Button35.Name = "Button35"
@@ -42,7 +42,7 @@ Partial Friend Class OptionsForm
         '
         'Button9
         '
-        Me.Button9.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Button9.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Button9.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Button9.Location = New System.Drawing.Point(6, 48)
         Me.Button9.Name = "Button9"
@@ -52,7 +52,7 @@ Partial Friend Class OptionsForm
         'ComboBox15
         '
         Me.ComboBox15.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox15.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.ComboBox15.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.ComboBox15.ForeColor = System.Drawing.SystemColors.ControlText
         Me.ComboBox15.Location = New System.Drawing.Point(6, 20)
         Me.ComboBox15.Name = "ComboBox15"
@@ -64,7 +64,7 @@ Partial Friend Class OptionsForm
         Me.GroupBoxCheckable2.Controls.Add(Me.Button8)
         Me.GroupBoxCheckable2.Controls.Add(Me.Button7)
         Me.GroupBoxCheckable2.Controls.Add(Me.TextBox1)
-        Me.GroupBoxCheckable2.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.GroupBoxCheckable2.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.GroupBoxCheckable2.ForeColor = System.Drawing.Color.Blue
         Me.GroupBoxCheckable2.Location = New System.Drawing.Point(9, 22)
         Me.GroupBoxCheckable2.Name = "GroupBoxCheckable2"
@@ -74,7 +74,7 @@ Partial Friend Class OptionsForm
         '
         'Button8
         '
-        Me.Button8.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Button8.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Button8.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Button8.Location = New System.Drawing.Point(418, 18)
         Me.Button8.Name = "Button8"
@@ -83,7 +83,7 @@ Partial Friend Class OptionsForm
         '
         'Button7
         '
-        Me.Button7.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Bold, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Button7.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Button7.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Button7.Location = New System.Drawing.Point(378, 18)
         Me.Button7.Name = "Button7"
@@ -93,7 +93,7 @@ Partial Friend Class OptionsForm
         '
         'TextBox1
         '
-        Me.TextBox1.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.TextBox1.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.TextBox1.Location = New System.Drawing.Point(6, 20)
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.ReadOnly = True
@@ -111,7 +111,7 @@ Partial Friend Class OptionsForm
         Me.GroupBoxCheckable4.Controls.Add(Me.GroupBox21)
         Me.GroupBoxCheckable4.Controls.Add(Me.CheckBox27)
         Me.GroupBoxCheckable4.Controls.Add(Me.CheckBox26)
-        Me.GroupBoxCheckable4.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.GroupBoxCheckable4.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.GroupBoxCheckable4.ForeColor = System.Drawing.Color.Blue
         Me.GroupBoxCheckable4.Location = New System.Drawing.Point(4, 4)
         Me.GroupBoxCheckable4.Name = "GroupBoxCheckable4"
@@ -121,7 +121,7 @@ Partial Friend Class OptionsForm
         '
         'CheckBox35
         '
-        Me.CheckBox35.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.CheckBox35.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.CheckBox35.ForeColor = System.Drawing.SystemColors.ControlText
         Me.CheckBox35.Location = New System.Drawing.Point(276, 58)
         Me.CheckBox35.Name = "CheckBox35"
@@ -141,7 +141,7 @@ Partial Friend Class OptionsForm
         '
         'RadioButton28
         '
-        Me.RadioButton28.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.RadioButton28.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.RadioButton28.ForeColor = System.Drawing.SystemColors.ControlText
         Me.RadioButton28.Location = New System.Drawing.Point(12, 42)
         Me.RadioButton28.Name = "RadioButton28"
@@ -151,7 +151,7 @@ Partial Friend Class OptionsForm
         'RadioButton27
         '
         Me.RadioButton27.Checked = True
-        Me.RadioButton27.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.RadioButton27.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.RadioButton27.ForeColor = System.Drawing.SystemColors.ControlText
         Me.RadioButton27.Location = New System.Drawing.Point(12, 22)
         Me.RadioButton27.Name = "RadioButton27"
@@ -180,7 +180,7 @@ Partial Friend Class OptionsForm
         'Button27
         '
         Me.Button27.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.Button27.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Button27.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Button27.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Button27.Location = New System.Drawing.Point(428, 54)
         Me.Button27.Name = "Button27"
@@ -189,7 +189,7 @@ Partial Friend Class OptionsForm
         '
         'Label17
         '
-        Me.Label17.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Label17.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Label17.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Label17.Location = New System.Drawing.Point(310, 90)
         Me.Label17.Name = "Label17"
@@ -199,7 +199,7 @@ Partial Friend Class OptionsForm
         '
         'Label14
         '
-        Me.Label14.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Label14.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Label14.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Label14.Location = New System.Drawing.Point(86, 90)
         Me.Label14.Name = "Label14"
@@ -209,7 +209,7 @@ Partial Friend Class OptionsForm
         '
         'NumericUpDown18
         '
-        Me.NumericUpDown18.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.NumericUpDown18.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.NumericUpDown18.Location = New System.Drawing.Point(484, 88)
         Me.NumericUpDown18.Maximum = New Decimal(New Integer() {64, 0, 0, 0})
         Me.NumericUpDown18.Minimum = New Decimal(New Integer() {10, 0, 0, 0})
@@ -220,7 +220,7 @@ Partial Friend Class OptionsForm
         '
         'NumericUpDown17
         '
-        Me.NumericUpDown17.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.NumericUpDown17.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.NumericUpDown17.Location = New System.Drawing.Point(260, 88)
         Me.NumericUpDown17.Maximum = New Decimal(New Integer() {64, 0, 0, 0})
         Me.NumericUpDown17.Minimum = New Decimal(New Integer() {10, 0, 0, 0})
@@ -231,7 +231,7 @@ Partial Friend Class OptionsForm
         '
         'TextBox2
         '
-        Me.TextBox2.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.TextBox2.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.TextBox2.Location = New System.Drawing.Point(6, 56)
         Me.TextBox2.Name = "TextBox2"
         Me.TextBox2.ReadOnly = True
@@ -250,7 +250,7 @@ Partial Friend Class OptionsForm
         'Button26
         '
         Me.Button26.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.Button26.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Bold, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Button26.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Button26.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Button26.Location = New System.Drawing.Point(382, 54)
         Me.Button26.Name = "Button26"
@@ -260,7 +260,7 @@ Partial Friend Class OptionsForm
         '
         'RadioButton26
         '
-        Me.RadioButton26.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.RadioButton26.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.RadioButton26.ForeColor = System.Drawing.SystemColors.ControlText
         Me.RadioButton26.Location = New System.Drawing.Point(6, 36)
         Me.RadioButton26.Name = "RadioButton26"
@@ -270,7 +270,7 @@ Partial Friend Class OptionsForm
         'RadioButton25
         '
         Me.RadioButton25.Checked = True
-        Me.RadioButton25.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.RadioButton25.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.RadioButton25.ForeColor = System.Drawing.SystemColors.ControlText
         Me.RadioButton25.Location = New System.Drawing.Point(6, 16)
         Me.RadioButton25.Name = "RadioButton25"
@@ -282,7 +282,7 @@ Partial Friend Class OptionsForm
         '
         Me.GroupBox20.Controls.Add(Me.Label11)
         Me.GroupBox20.Controls.Add(Me.Button21)
-        Me.GroupBox20.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.GroupBox20.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.GroupBox20.ForeColor = System.Drawing.Color.Blue
         Me.GroupBox20.Location = New System.Drawing.Point(276, 78)
         Me.GroupBox20.Name = "GroupBox20"
@@ -292,7 +292,7 @@ Partial Friend Class OptionsForm
         '
         'Label11
         '
-        Me.Label11.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Label11.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Label11.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Label11.Location = New System.Drawing.Point(6, 16)
         Me.Label11.Name = "Label11"
@@ -303,7 +303,7 @@ Partial Friend Class OptionsForm
         'Button21
         '
         Me.Button21.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.Button21.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Bold, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Button21.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Button21.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Button21.Location = New System.Drawing.Point(226, 14)
         Me.Button21.Name = "Button21"
@@ -330,7 +330,7 @@ Partial Friend Class OptionsForm
         'Button25
         '
         Me.Button25.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.Button25.Font = New System.Drawing.Font("Webdings", 12.0!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(2, Byte))
+        Me.Button25.Font = New System.Drawing.Font("Webdings", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
         Me.Button25.Location = New System.Drawing.Point(234, 102)
         Me.Button25.Name = "Button25"
         Me.Button25.Size = New System.Drawing.Size(22, 32)
@@ -340,7 +340,7 @@ Partial Friend Class OptionsForm
         'Button24
         '
         Me.Button24.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.Button24.Font = New System.Drawing.Font("Webdings", 12.0!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(2, Byte))
+        Me.Button24.Font = New System.Drawing.Font("Webdings", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
         Me.Button24.Location = New System.Drawing.Point(234, 60)
         Me.Button24.Name = "Button24"
         Me.Button24.Size = New System.Drawing.Size(22, 32)
@@ -350,7 +350,7 @@ Partial Friend Class OptionsForm
         'ListBox2
         '
         Me.ListBox2.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
-        Me.ListBox2.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.ListBox2.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.ListBox2.ItemHeight = 14
         Me.ListBox2.Location = New System.Drawing.Point(136, 38)
         Me.ListBox2.Name = "ListBox2"
@@ -359,7 +359,7 @@ Partial Friend Class OptionsForm
         '
         'Label13
         '
-        Me.Label13.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Label13.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Label13.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Label13.Location = New System.Drawing.Point(136, 6)
         Me.Label13.Name = "Label13"
@@ -370,7 +370,7 @@ Partial Friend Class OptionsForm
         'Button23
         '
         Me.Button23.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.Button23.Font = New System.Drawing.Font("Webdings", 12.0!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(2, Byte))
+        Me.Button23.Font = New System.Drawing.Font("Webdings", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
         Me.Button23.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Button23.Location = New System.Drawing.Point(106, 108)
         Me.Button23.Name = "Button23"
@@ -381,7 +381,7 @@ Partial Friend Class OptionsForm
         'Button22
         '
         Me.Button22.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.Button22.Font = New System.Drawing.Font("Webdings", 12.0!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(2, Byte))
+        Me.Button22.Font = New System.Drawing.Font("Webdings", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
         Me.Button22.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Button22.Location = New System.Drawing.Point(106, 64)
         Me.Button22.Name = "Button22"
@@ -392,7 +392,7 @@ Partial Friend Class OptionsForm
         'ListBox1
         '
         Me.ListBox1.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
-        Me.ListBox1.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.ListBox1.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.ListBox1.ItemHeight = 14
         Me.ListBox1.Location = New System.Drawing.Point(8, 38)
         Me.ListBox1.Name = "ListBox1"
@@ -401,7 +401,7 @@ Partial Friend Class OptionsForm
         '
         'Label12
         '
-        Me.Label12.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Label12.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Label12.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Label12.Location = New System.Drawing.Point(8, 6)
         Me.Label12.Name = "Label12"
@@ -411,7 +411,7 @@ Partial Friend Class OptionsForm
         '
         'CheckBox27
         '
-        Me.CheckBox27.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.CheckBox27.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.CheckBox27.ForeColor = System.Drawing.SystemColors.ControlText
         Me.CheckBox27.Location = New System.Drawing.Point(276, 38)
         Me.CheckBox27.Name = "CheckBox27"
@@ -420,7 +420,7 @@ Partial Friend Class OptionsForm
         '
         'CheckBox26
         '
-        Me.CheckBox26.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.CheckBox26.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.CheckBox26.ForeColor = System.Drawing.SystemColors.ControlText
         Me.CheckBox26.Location = New System.Drawing.Point(276, 18)
         Me.CheckBox26.Name = "CheckBox26"
@@ -429,7 +429,7 @@ Partial Friend Class OptionsForm
         '
         'Button18
         '
-        Me.Button18.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Button18.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Button18.Location = New System.Drawing.Point(134, 746)
         Me.Button18.Name = "Button18"
         Me.Button18.TabIndex = 4
@@ -479,7 +479,7 @@ Partial Friend Class OptionsForm
         '
         'CheckBox30
         '
-        Me.CheckBox30.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.CheckBox30.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.CheckBox30.Location = New System.Drawing.Point(4, 164)
         Me.CheckBox30.Name = "CheckBox30"
         Me.CheckBox30.Size = New System.Drawing.Size(544, 18)
@@ -487,7 +487,7 @@ Partial Friend Class OptionsForm
         '
         'Label8
         '
-        Me.Label8.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Label8.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Label8.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Label8.Location = New System.Drawing.Point(4, 290)
         Me.Label8.Name = "Label8"
@@ -497,7 +497,7 @@ Partial Friend Class OptionsForm
         '
         'CheckBox6
         '
-        Me.CheckBox6.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.CheckBox6.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.CheckBox6.Location = New System.Drawing.Point(4, 24)
         Me.CheckBox6.Name = "CheckBox6"
         Me.CheckBox6.Size = New System.Drawing.Size(544, 18)
@@ -505,7 +505,7 @@ Partial Friend Class OptionsForm
         '
         'NumericUpDown7
         '
-        Me.NumericUpDown7.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.NumericUpDown7.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.NumericUpDown7.Location = New System.Drawing.Point(478, 42)
         Me.NumericUpDown7.Maximum = New Decimal(New Integer() {10, 0, 0, 0})
         Me.NumericUpDown7.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
@@ -517,7 +517,7 @@ Partial Friend Class OptionsForm
         'GroupBox4
         '
         Me.GroupBox4.Controls.Add(Me.ComboBoxEx2)
-        Me.GroupBox4.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.GroupBox4.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.GroupBox4.ForeColor = System.Drawing.Color.Blue
         Me.GroupBox4.Location = New System.Drawing.Point(4, 186)
         Me.GroupBox4.Name = "GroupBox4"
@@ -530,7 +530,7 @@ Partial Friend Class OptionsForm
         Me.ComboBoxEx2.CursorColor = System.Drawing.Color.FromArgb(CType(CType(49, Byte), Integer), CType(CType(106, Byte), Integer), CType(CType(197, Byte), Integer))
         Me.ComboBoxEx2.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawVariable
         Me.ComboBoxEx2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxEx2.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.ComboBoxEx2.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.ComboBoxEx2.ItemHeight = 19
         Me.ComboBoxEx2.Location = New System.Drawing.Point(8, 16)
         Me.ComboBoxEx2.Name = "ComboBoxEx2"
@@ -539,7 +539,7 @@ Partial Friend Class OptionsForm
         '
         'CheckBox7
         '
-        Me.CheckBox7.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.CheckBox7.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.CheckBox7.Location = New System.Drawing.Point(4, 44)
         Me.CheckBox7.Name = "CheckBox7"
         Me.CheckBox7.Size = New System.Drawing.Size(470, 18)
@@ -547,7 +547,7 @@ Partial Friend Class OptionsForm
         '
         'CheckBox19
         '
-        Me.CheckBox19.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.CheckBox19.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.CheckBox19.Location = New System.Drawing.Point(4, 64)
         Me.CheckBox19.Name = "CheckBox19"
         Me.CheckBox19.Size = New System.Drawing.Size(544, 18)
@@ -555,7 +555,7 @@ Partial Friend Class OptionsForm
         '
         'CheckBox11
         '
-        Me.CheckBox11.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.CheckBox11.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.CheckBox11.Location = New System.Drawing.Point(4, 84)
         Me.CheckBox11.Name = "CheckBox11"
         Me.CheckBox11.Size = New System.Drawing.Size(544, 18)
@@ -563,7 +563,7 @@ Partial Friend Class OptionsForm
         '
         'CheckBox16
         '
-        Me.CheckBox16.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.CheckBox16.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.CheckBox16.Location = New System.Drawing.Point(4, 104)
         Me.CheckBox16.Name = "CheckBox16"
         Me.CheckBox16.Size = New System.Drawing.Size(544, 18)
@@ -572,7 +572,7 @@ Partial Friend Class OptionsForm
         'GroupBox5
         '
         Me.GroupBox5.Controls.Add(Me.ComboBox10)
-        Me.GroupBox5.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.GroupBox5.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.GroupBox5.ForeColor = System.Drawing.Color.Blue
         Me.GroupBox5.Location = New System.Drawing.Point(4, 238)
         Me.GroupBox5.Name = "GroupBox5"
@@ -583,7 +583,7 @@ Partial Friend Class OptionsForm
         'ComboBox10
         '
         Me.ComboBox10.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox10.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.ComboBox10.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.ComboBox10.ItemHeight = 14
         Me.ComboBox10.Location = New System.Drawing.Point(8, 16)
         Me.ComboBox10.Name = "ComboBox10"
@@ -592,7 +592,7 @@ Partial Friend Class OptionsForm
         '
         'CheckBox18
         '
-        Me.CheckBox18.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.CheckBox18.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.CheckBox18.Location = New System.Drawing.Point(4, 144)
         Me.CheckBox18.Name = "CheckBox18"
         Me.CheckBox18.Size = New System.Drawing.Size(544, 18)
@@ -600,7 +600,7 @@ Partial Friend Class OptionsForm
         '
         'NumericUpDown15
         '
-        Me.NumericUpDown15.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.NumericUpDown15.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.NumericUpDown15.Location = New System.Drawing.Point(482, 288)
         Me.NumericUpDown15.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
         Me.NumericUpDown15.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
@@ -611,7 +611,7 @@ Partial Friend Class OptionsForm
         '
         'CheckBox17
         '
-        Me.CheckBox17.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.CheckBox17.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.CheckBox17.Location = New System.Drawing.Point(4, 124)
         Me.CheckBox17.Name = "CheckBox17"
         Me.CheckBox17.Size = New System.Drawing.Size(544, 18)
@@ -619,7 +619,7 @@ Partial Friend Class OptionsForm
         '
         'CheckBox3
         '
-        Me.CheckBox3.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.CheckBox3.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.CheckBox3.Location = New System.Drawing.Point(4, 4)
         Me.CheckBox3.Name = "CheckBox3"
         Me.CheckBox3.Size = New System.Drawing.Size(470, 18)
@@ -673,7 +673,7 @@ Partial Friend Class OptionsForm
         Me.Panel4.Controls.Add(Me.GroupBox6)
         Me.Panel4.Controls.Add(Me.CheckBox29)
         Me.Panel4.Controls.Add(Me.CheckBox28)
-        Me.Panel4.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, CType(3, System.Drawing.GraphicsUnit), CType(204, Byte))
+        Me.Panel4.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.Panel4.Location = New System.Drawing.Point(60, 60)
         Me.Panel4.Name = "Panel4"
         Me.Panel4.Size = New System.Drawing.Size(552, 320)
