@@ -3,10 +3,10 @@ Imports NUnit.Framework
 
 <TestFixture()> Public Class LauncherTests
 
-    ' L1: the launcher reads Page0/DelayStartUp from Config.xml beside it, waits, then starts TrafficMonitor.exe
+    ' The launcher reads Page0/DelayStartUp from Config.xml beside it, waits, then starts TrafficMonitor.exe
     ' beside it with its own command line.
     <Test()> Public Sub StartsTheMonitorAfterTheConfiguredDelay()
-        Dim Folder As String = Path.Combine(Path.GetTempPath(), "l1-" & Guid.NewGuid().ToString("N"))
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "launcher-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Folder)
         Dim Bin As String = AppDomain.CurrentDomain.BaseDirectory
         For Each Name As String In New String() {"TrafficMonitorStartUpServer.exe", "mmvLibrary.dll"}

@@ -4,8 +4,8 @@ Imports NUnit.Framework
 Imports Traffic_Monitor
 Imports mmvLibrary.mmvContextMenu
 
-' M4 main menu, M5 label menu, M6 info panel, M7 help window, M8 about dialog, M16 window behaviour, M17 language and
-' M19 error handling. Menu items are clicked through the menu itself: it pops up (its Popup handler runs) and the
+' The main menu, the label menu, the info panel, the help window, the about dialog, window behaviour, language and
+' error handling. Menu items are clicked through the menu itself: it pops up (its Popup handler runs) and the
 ' item is picked as a mouse release picks it.
 <TestFixture(), NonParallelizable()> Public Class MenusTests
 
@@ -20,7 +20,7 @@ Imports mmvLibrary.mmvContextMenu
         File.Delete(Path.Combine(LanguageFolder, "Foobar.txt"))
     End Sub
 
-    ' M4: reset totals rebases the user counters, reset session time zeroes the timer, pause is checked when the
+    ' Reset totals rebases the user counters, reset session time zeroes the timer, pause is checked when the
     ' menu shows again, reset peaks clears them, show/hide toggles the window with its text, the info panel opens
     ' at the window's corner.
     <Test()> Public Sub MainMenuItemsDoWhatTheySay()
@@ -58,7 +58,7 @@ Imports mmvLibrary.mmvContextMenu
         Assert.That(R, [Is].EqualTo(New Object() {True, 0, True, True, True, False, Res.GetString("30", "MENU"), True, Res.GetString("29", "MENU"), True}))
     End Sub
 
-    ' M4 fast options: a toggle is applied at once and saved in Config.xml, and its check follows the option; the
+    ' Fast options: a toggle is applied at once and saved in Config.xml, and its check follows the option; the
     ' language submenu lists the language files with the chosen one marked; the extra submenu reads and toggles
     ' the two registry values.
     <Test()> Public Sub FastOptionsApplySaveListLanguagesAndToggleRegistry()
@@ -106,7 +106,7 @@ Imports mmvLibrary.mmvContextMenu
         Assert.That(R(8), [Is].EqualTo(R(7)))
     End Sub
 
-    ' M5: a right click on a label lists the 30 counters with the shown one disabled and underlined; picking one
+    ' A right click on a label lists the 30 counters with the shown one disabled and underlined; picking one
     ' makes the label show it; the commands below the counters leave it as it is.
     <Test()> Public Sub LabelMenuChoosesTheCounter()
         Dim M As Monitor = Start()
@@ -129,7 +129,7 @@ Imports mmvLibrary.mmvContextMenu
         Assert.That(R, [Is].EqualTo(New Object() {True, Monitor.Res.GetString("30", "NAMES_COUNTERS"), False, True, 8, True, 8}))
     End Sub
 
-    ' M5: a text colour chosen from a label's Colours submenu is kept in the options, so the next ApplyOptions and
+    ' A text colour chosen from a label's Colours submenu is kept in the options, so the next ApplyOptions and
     ' save keep it.
     <Test()> Public Sub LabelMenuColourIsKeptInTheOptions()
         Dim M As Monitor = Start()
@@ -162,7 +162,7 @@ Imports mmvLibrary.mmvContextMenu
         Assert.That(Kept, [Is].EqualTo(New Integer() {Color.Red.ToArgb(), Color.Red.ToArgb()}))
     End Sub
 
-    ' M6: resting on the window opens the panel after the delay at the cursor; it follows the row under the cursor,
+    ' Resting on the window opens the panel after the delay at the cursor; it follows the row under the cursor,
     ' a right click in the marker column marks that row, and leaving closes it.
     <Test()> Public Sub InfoPanelOpensFollowsAndCloses()
         Dim M As Monitor = Start()
@@ -193,7 +193,7 @@ Imports mmvLibrary.mmvContextMenu
         Assert.That(R, [Is].EqualTo(New Object() {True, 8, True, True}))
     End Sub
 
-    ' M7: F1 opens one help window with the short and full names; resting on a row shows its tooltip; OK closes it.
+    ' F1 opens one help window with the short and full names; resting on a row shows its tooltip; OK closes it.
     <Test()> Public Sub HelpWindowShowsNamesTooltipsAndCloses()
         Dim M As Monitor = Start()
         Dim R As Object() = OnUI(M, Function()
@@ -215,7 +215,7 @@ Imports mmvLibrary.mmvContextMenu
         Assert.That(R, [Is].EqualTo(New Object() {True, True, Res.GetString("31", "NAMES_COUNTERS"), Res.GetString("31", "SHORT_NAMES_COUNTERS"), Res.GetString("6", "TOOL_TIP"), True, True}))
     End Sub
 
-    ' M8: the About item shows the name, texts, version and build date, with the English credits for English.
+    ' The About item shows the name, texts, version and build date, with the English credits for English.
     <Test()> Public Sub AboutShowsTheTexts()
         Dim M As Monitor = Start()
         Dim Text As String = OnUI(M, Function()
@@ -234,7 +234,7 @@ Imports mmvLibrary.mmvContextMenu
         StringAssert.Contains("The main beta-tester:", Text)
     End Sub
 
-    ' M16: the magnetic border snaps the window to the edge; opacity and topmost follow the options; idle traffic
+    ' The magnetic border snaps the window to the edge; opacity and topmost follow the options; idle traffic
     ' hides the window after the set time and traffic brings it back; a lost interface hides it until one is found.
     <Test()> Public Sub WindowFollowsBorderOpacityTopmostIdleAndInterface()
         Dim M As Monitor = Start()
@@ -265,7 +265,7 @@ Imports mmvLibrary.mmvContextMenu
         Assert.That(R, [Is].EqualTo(New Object() {0, 0.8, False, True, False, True, False, True}))
     End Sub
 
-    ' M16: a saved window wider than the screen starts fitted inside the magnetic border.
+    ' A saved window wider than the screen starts fitted inside the magnetic border.
     <Test()> Public Sub WideSavedWindowStartsFitted()
         Dim Area As Rectangle = Screen.PrimaryScreen.WorkingArea
         Dim XML As New mmvLibrary.HelperClasses.XMLResource(Folder)
@@ -278,7 +278,7 @@ Imports mmvLibrary.mmvContextMenu
         Assert.That(Place, [Is].EqualTo(New Rectangle(0, 0, Area.Width - (10 + 2) * 2 - 2, 74)))
     End Sub
 
-    ' M16 escape from the mouse: the window jumps to the other half, hides, or turns transparent on enter, and is
+    ' Escape from the mouse: the window jumps to the other half, hides, or turns transparent on enter, and is
     ' restored once the cursor is off its old place (the hidden one only after the set time).
     <Test()> Public Sub EscapeFromMouseDodgesHidesOrFades()
         Dim M As Monitor = Start()
@@ -311,7 +311,7 @@ Imports mmvLibrary.mmvContextMenu
         Assert.That(R, [Is].EqualTo(New Object() {True, True, True, True, True, 0.3, 1.0}))
     End Sub
 
-    ' M17: a language chosen in the fast menu is taken, saved and changes the texts; choosing it again is taken
+    ' A language chosen in the fast menu is taken, saved and changes the texts; choosing it again is taken
     ' as it is; a name that is no culture's gets the message and changes nothing.
     <Test()> Public Sub LanguageChoiceIsSavedOrRefused()
         Dim English As String = File.ReadAllText(Path.Combine(LanguageFolder, "English.txt"))
@@ -349,7 +349,7 @@ Imports mmvLibrary.mmvContextMenu
         Assert.That(After, [Is].EqualTo("German|Zähler zurücksetzen"))
     End Sub
 
-    ' M19: an unhandled exception on the UI thread is written to Error.log and shows the bug dialog; Ignore goes on.
+    ' An unhandled exception on the UI thread is written to Error.log and shows the bug dialog; Ignore goes on.
     <Test()> Public Sub UIExceptionIsLoggedAndShowsTheBugDialog()
         Dim M As Monitor = Start()
         Dim Faulty As Form = OnUI(M, Function()
@@ -369,7 +369,7 @@ Imports mmvLibrary.mmvContextMenu
         Assert.That(Running)
     End Sub
 
-    ' M19: an exception from F3 and from a clicked menu item (run after the click) reaches the same handler.
+    ' An exception from F3 and from a clicked menu item (run after the click) reaches the same handler.
     <Test()> Public Sub KeyAndMenuItemExceptionsShowTheBugDialog()
         Dim M As Monitor = Start()
         Dim CM As ContextMenu = CType(Field(M, "CM"), ContextMenu)

@@ -8,7 +8,7 @@ Imports Traffic_Monitor
         CleanFolder()
     End Sub
 
-    ' M1, M2, M18: a first start with no Config.xml shows the four labels with live values of the selected
+    ' A first start with no Config.xml shows the four labels with live values of the selected
     ' interface; Exit saves Config.xml, clears IsDamaged, and the next start restores the window's place.
     <Test()> Public Sub StartsCountsExitsAndRestores()
         Dim M As Monitor = Start()
@@ -30,7 +30,7 @@ Imports Traffic_Monitor
         Quit(M)
     End Sub
 
-    ' M1: a damaged Config.xml gets the message once and is put aside; the monitor starts from the default values.
+    ' A damaged Config.xml gets the message once and is put aside; the monitor starts from the default values.
     <Test()> Public Sub DamagedConfigStartsFromDefaults()
         File.WriteAllText(Path.Combine(Folder, "Config.xml"), "<?xml version=""1.0""?><Traffic_Monitor_ConfigFile><Namespace Name=""Page0""><Section Name=""Page0""><Value Key=""NUD7"">5</Value></Section></Namespace><Section Name=""Pa")
         Dim Boxes As New List(Of Form)
@@ -137,7 +137,7 @@ Imports Traffic_Monitor
         Assert.That(Clocks, [Is].EqualTo(New Integer() {1, 0, 0, 1, 0, 1, 0, 1}))
     End Sub
 
-    ' M3: the tray gauges are repainted from the counters; hovering shows the speeds, totals, IP and clocks
+    ' The tray gauges are repainted from the counters; hovering shows the speeds, totals, IP and clocks
     ' under their own names; a left click hides and shows the window.
     <Test()> Public Sub TrayIconsShowAndToggleTheWindow()
         Dim M As Monitor = Start()
@@ -164,7 +164,7 @@ Imports Traffic_Monitor
         Assert.That(Shown, [Is].EqualTo(New Boolean() {False, True}))
     End Sub
 
-    ' M3: with both tray icons set to "do not show", the first is forced on and shown.
+    ' With both tray icons set to "do not show", the first is forced on and shown.
     <Test()> Public Sub BothTrayIconsOffStillShowTheFirst()
         Dim M As Monitor = Start()
         Dim Shown As Boolean() = OnUI(M, Function()
@@ -176,7 +176,7 @@ Imports Traffic_Monitor
         Assert.That(Shown, [Is].EqualTo(New Boolean() {True, True, False}))
     End Sub
 
-    ' M2: the graph-only view lays its graph over the whole window when chosen, and again after a resize.
+    ' The graph-only view lays its graph over the whole window when chosen, and again after a resize.
     <Test()> Public Sub GraphOnlyViewFillsTheWindow()
         Dim M As Monitor = Start()
         Dim Rects As Rectangle() = OnUI(M, Function()

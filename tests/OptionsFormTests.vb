@@ -61,7 +61,7 @@ Imports Traffic_Monitor
         End Using
     End Sub
 
-    ' M9: changes on several pages, OK: the options take them at once, the dialog closes, and the next start reads
+    ' Changes on several pages, OK: the options take them at once, the dialog closes, and the next start reads
     ' them back from Config.xml.
     <Test()> Public Sub OkAppliesAndSavesThePages()
         Dim M As Monitor = Start()
@@ -92,7 +92,7 @@ Imports Traffic_Monitor
         Assert.That(Back, [Is].EqualTo(New Object() {False, 33, 1, False, 5000, True, 2, 40, 2, 1, Color.Red.ToArgb()}))
     End Sub
 
-    ' M9: on a first start Apply also stores the language, which renews the dialog's texts: the scheme chosen for an
+    ' On a first start Apply also stores the language, which renews the dialog's texts: the scheme chosen for an
     ' alert stays chosen, on its page and through the next OK.
     <Test()> Public Sub AlertSchemeAndPageSurviveApply()
         Dim M As Monitor = Start()

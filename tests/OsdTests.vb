@@ -1,7 +1,7 @@
 Imports NUnit.Framework
 Imports Traffic_Monitor
 
-' M12: the OSD overlay and its menu; M13: the colour designer of the warnings' colour schemes.
+' The OSD overlay and its menu; the colour designer of the warnings' colour schemes.
 <TestFixture(), NonParallelizable()> Public Class OsdTests
 
     <SetUp()> Public Sub CleanStart()

@@ -2,7 +2,7 @@ Imports System.IO
 Imports NUnit.Framework
 Imports Traffic_Monitor
 
-' M11: the hourly report in Report.dat, the CurrentTrafficValues.dat snapshot and the erasing of old records.
+' The hourly report in Report.dat, the CurrentTrafficValues.dat snapshot and the erasing of old records.
 <TestFixture(), NonParallelizable()> Public Class ReportTests
 
     Private ReadOnly DatPath As String = Path.Combine(Folder, "Report.dat")

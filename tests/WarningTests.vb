@@ -4,7 +4,7 @@ Imports Microsoft.Win32
 Imports NUnit.Framework
 Imports Traffic_Monitor
 
-' M10 warnings, M14 remote tracking and M15 autostart. Options are set as saved in Config.xml or, on a running monitor,
+' Warnings, remote tracking and autostart. Options are set as saved in Config.xml or, on a running monitor,
 ' in its Opt fields; the remote state comes from RemoteAccess entries in Mono's local System log.
 <TestFixture(), NonParallelizable()> Public Class WarningTests
 
@@ -35,7 +35,7 @@ Imports Traffic_Monitor
         End Using
     End Sub
 
-    ' M10: the IP change found on the first tick slides in at the right edge in the default scheme and is logged; the
+    ' The IP change found on the first tick slides in at the right edge in the default scheme and is logged; the
     ' reminders of slot 0 queue behind it, the delayed hide brings the next in the slot's scheme, and the close
     ' button drops the queue.
     <Test()> Public Sub WarningsSlideInQueueAndAreLogged()
@@ -66,7 +66,7 @@ Imports Traffic_Monitor
         Quit(M)
     End Sub
 
-    ' M10 rules, tick by tick: a traffic step counts from the value at the last warning; the remote-time warning comes
+    ' Warning rules, tick by tick: a traffic step counts from the value at the last warning; the remote-time warning comes
     ' one minute later each time; the idle count restarts after its warning and on traffic; the session-time warning
     ' fires on its exact second with its own text; a lost interface warns once.
     <Test()> Public Sub ChecksFollowTheirThresholds()
@@ -136,7 +136,7 @@ Imports Traffic_Monitor
         Quit(M)
     End Sub
 
-    ' M14: a 20158 entry written before the start makes the monitor start connected: the two registry values are
+    ' A 20158 entry written before the start makes the monitor start connected: the two registry values are
     ' turned off, the remote clock runs and the warning is logged. A 20159 entry written while it runs disconnects it,
     ' restores the values and stops the clock; a new 20158 connects it again with the clock erased and the values off.
     <Test()> Public Sub RemoteEntriesConnectAndDisconnect()
@@ -166,7 +166,7 @@ Imports Traffic_Monitor
         Quit(M)
     End Sub
 
-    ' M14: watching turned on in the options takes effect at once: a 20158 entry connects; turned off, one changes nothing.
+    ' Watching turned on in the options takes effect at once: a 20158 entry connects; turned off, one changes nothing.
     <Test()> Public Sub RemoteWatchingFollowsAppliedOption()
         Dim M As Monitor = Start()
         Dim Watch As Action(Of Boolean) = Sub(Enabled) OnUI(M, Sub()
@@ -226,7 +226,7 @@ Imports Traffic_Monitor
         Quit(M)
     End Sub
 
-    ' M15: StartUp writes the HKCU Run value, the command line, or with a delay the launcher beside the program with
+    ' StartUp writes the HKCU Run value, the command line, or with a delay the launcher beside the program with
     ' this start's arguments; turning it off deletes the value.
     <Test()> Public Sub StartUpWritesAndDeletesTheRunValue()
         Save("Page0", "StartUp", True)
