@@ -390,10 +390,10 @@ Partial Class Monitor
 
         ' The splash screen closes only after the counters, timers and both threads have been
         ' started.
-        If SP IsNot Nothing Then
-            SP.Close()
-            SP.Dispose()
-            SP = Nothing
+        If Splash IsNot Nothing Then
+            Splash.Close()
+            Splash.Dispose()
+            Splash = Nothing
         End If
 
         ' IsDamaged is written True on every start below, so a True value read here means the

@@ -23,16 +23,16 @@ Partial Friend Class Monitor
     ''' </summary>
     Private Sub SetLanguagesInOptionsForm()
         Dim LanguageIndex, SelectedIndex As Integer
-        Dim DfltLang As String
+        Dim LanguageName As String
         CreateComboBoxEx2(Res.GetAllLanguageNames)
-        DfltLang = GetSelectedLanguageName(Nothing)
+        LanguageName = GetSelectedLanguageName(Nothing)
         ' With no saved language name, the first word of the culture name is used: "English
         ' (United States)" gives "English". Trim also treats a name made only of spaces as
         ' missing.
-        If DfltLang Is Nothing OrElse Trim(DfltLang).Length = 0 Then DfltLang = System.Text.RegularExpressions.Regex.Match(System.Windows.Forms.Application.CurrentCulture.EnglishName, "^\w+").Value
+        If LanguageName Is Nothing OrElse Trim(LanguageName).Length = 0 Then LanguageName = System.Text.RegularExpressions.Regex.Match(System.Windows.Forms.Application.CurrentCulture.EnglishName, "^\w+").Value
         ' FindString matches a case-insensitive prefix. If neither this name nor "English" is
         ' found, the index is -1 and no language is selected.
-        LanguageIndex = OptForm.ComboBoxEx2.FindString(DfltLang)
+        LanguageIndex = OptForm.ComboBoxEx2.FindString(LanguageName)
         If LanguageIndex = -1 Then
             OptForm.ComboBoxEx2.SelectedIndex = OptForm.ComboBoxEx2.FindString("English")
         Else

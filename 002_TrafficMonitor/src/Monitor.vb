@@ -80,7 +80,7 @@ Partial Friend Class Monitor
     Private Const WM_ATM As String = "AllowTextMessage"
     Private Const WM_WM As String = "WarningMessages"
 
-    Private Shared SP As SplashScreen
+    Private Shared Splash As SplashScreen
 
     Friend Shared Mutex As System.Threading.Mutex
     Friend Shared XMLres As XMLResource
@@ -317,9 +317,9 @@ Partial Friend Class Monitor
             ' kept even if this copy exits below.
             XMLres.MainNode.SetValue("SplashScreen", "LastShow", Convert.ToBase64String(BitConverter.GetBytes(Now.Date.Ticks)))
             XMLres.Save()
-            SP = New SplashScreen
-            SP.Show()
-            SP.Refresh()
+            Splash = New SplashScreen
+            Splash.Show()
+            Splash.Refresh()
         End If
 
         ' A second copy is refused only when CheckCountCopyPrograms is on (the default is True).
