@@ -158,7 +158,7 @@ Partial Friend Class OptionsForm
     Private Function WM_ValueText(ByVal Index As Integer, ByVal Value As Long) As String
         Select Case Index
             Case 1 To 6
-                Return [ConvertToSize](Math.Max(Value, 0))
+                Return ConvertToSize(Math.Max(Value, 0))
             Case 0, 8, 9, 12, 13
                 Value = Math.Max(Value, 0)
                 Return Format(Value \ 3600, "00") & ":" & Format((Value \ 60) Mod 60, "00") & ":" & Format(Value Mod 60, "00")

@@ -337,9 +337,9 @@ Partial Friend Class OptionsForm
                 If ReportValue.Date.ToLongDateString = [Date].ToLongDateString AndAlso (((ReportValue.DL + ReportValue.UL) \ 8 >= refMonitor.Opt.NUD21) Or Not refMonitor.Opt.HideNothingDate) Then
                     Dim LI As ListViewItem = ListView1.Items.Add(ReportValue.Date.ToShortTimeString)
                     LI.Font = New Font("Arial", 8)
-                    LI.SubItems.Add([ConvertToSize](ReportValue.DL + ReportValue.UL))
-                    LI.SubItems.Add([ConvertToSize](ReportValue.DL))
-                    LI.SubItems.Add([ConvertToSize](ReportValue.UL))
+                    LI.SubItems.Add(ConvertToSize(ReportValue.DL + ReportValue.UL))
+                    LI.SubItems.Add(ConvertToSize(ReportValue.DL))
+                    LI.SubItems.Add(ConvertToSize(ReportValue.UL))
                     If LI.Index Mod 2 = 0 Then LI.BackColor = refMonitor.Opt.Colors(76)
                 End If
             Next
@@ -352,7 +352,7 @@ Partial Friend Class OptionsForm
         ListView1.EndUpdate()
     End Sub
 
-    Private Function [ConvertToSize](ByVal Value As Long) As String
+    Private Function ConvertToSize(ByVal Value As Long) As String
         ' Thresholds are decimal but divisors are binary. For example, 1,500,000 passes the 999999
         ' test and shows as 1500000 / 1048576 ≈ 1.4 of unit 4. A value from 1000 to 1023 shows as
         ' less than one unit 3.
