@@ -5,31 +5,6 @@ Imports mmvLibrary.HelperClasses
 Partial Class Monitor
     Inherits mmvLibrary.Windows.Forms.Form
 
-#Region "PRIVATE DECLARATIONS"
-
-    'SPLASH SCREEN
-
-    'LANGUAGES
-
-    'TIMER
-
-    'Context Menu Fast Option
-
-    'Context Menu FastChange Languages
-
-    'Context Menu Extra
-
-    'Network Interface Bitmap
-
-#End Region
-
-#Region "COMMON DECLARATIONS"
-
-    'Counters
-
-#End Region
-
-
 #Region "FORM LOADED"
 
     Private Sub Monitor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

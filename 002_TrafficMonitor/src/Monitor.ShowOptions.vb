@@ -1,21 +1,8 @@
 Partial Friend Class Monitor
     Inherits mmvLibrary.Windows.Forms.Form
 
-
-#Region "Variable"
-#Region "Constanats"
-#End Region
-
-#Region "FriendVarible"
-#End Region
-#End Region
-
 #Region "Class"
-#Region "Button"
-
-#End Region
-
-#Region "Optoins Form"
+#Region "Options Form"
     ''' <summary>
     ''' Fills the language list and selects the saved or system language, then sets every text of
     ''' the dialog. It can run again on an open dialog, so each list keeps its selection and the
