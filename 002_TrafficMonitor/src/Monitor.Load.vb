@@ -23,10 +23,8 @@ Partial Class Monitor
 
         DXSound = New mmvLibrary.HelperClasses.DXSound(Me)
 
-        Dim tt As mmvLibrary.Windows.Forms.ToolTip
-        tt = New mmvLibrary.Windows.Forms.ToolTip(Me)
-        ToolTip = tt
-        With tt
+        ToolTip = New mmvLibrary.Windows.Forms.ToolTip(Me)
+        With ToolTip
             .ClippingWidth = 500
             .DrawBorder = False
             .AddSize = New Size(6, 6)

@@ -277,8 +277,7 @@ Partial Class Monitor
     Friend Function GetSelectedLanguageName(ByVal DefaultName As String) As String
         ' The stored language is returned as it is. When there is no entry, the caller's default
         ' comes back instead.
-        Dim LanguageName As String = Convert.ToString(XMLres.MainNode.GetValue("Language", "Selected", DefaultName))
-        Return LanguageName
+        Return Convert.ToString(XMLres.MainNode.GetValue("Language", "Selected", DefaultName))
     End Function
 
     Friend Sub Languages()

@@ -495,7 +495,6 @@ Partial Friend Class Monitor
             .ComboBox13.SelectedIndex = Opt.CB13
         End With
         Dim index As Integer
-        Dim tmpSel As String
         ' FindString matches a case-insensitive prefix and returns -1 when nothing matches; that
         ' case falls back to the first interface.
         index = OptForm.ComboBox10.FindString(SaveSelectedInterfaceName)
@@ -503,8 +502,7 @@ Partial Friend Class Monitor
             OptForm.ComboBox10.SelectedIndex = index
             ' The saved name is replaced by the entry at SelectedInterfaceIndex, not by the
             ' matched combo text, so SelectedInterfaceIndex must lie inside tempInterfacesName.
-            tmpSel = tempInterfacesName(SelectedInterfaceIndex)
-            SaveSelectedInterfaceName = tmpSel
+            SaveSelectedInterfaceName = tempInterfacesName(SelectedInterfaceIndex)
         Else
             SelectedInterfaceIndex = 0
             ' With no interface list the literal text "Nothing" is stored as the name. When the
@@ -514,7 +512,6 @@ Partial Friend Class Monitor
             Else
                 SaveSelectedInterfaceName = AllInterfacesName(0)
             End If
-            tmpSel = SaveSelectedInterfaceName
         End If
         OptForm.TimeIsPaused = TimeIsPaused
         ' Runs pending messages, including the paint requested by Invalidate, before ShowDialog
