@@ -349,9 +349,9 @@ Partial Friend Class Monitor
             .NumericUpDown9.Value = Opt.NUD9
             .CheckBox34.Checked = Opt.ShowIndexInMaxGraph
             .CheckBox37.Checked = Opt.ShowRemoteConnected
-            .NumericUpDown2.Value = CInt(Opt.NUD2)
+            .NumericUpDown2.Value = Opt.NUD2
             .NumericUpDown6.Value = Opt.MaxFontSize
-            .NumericUpDown1.Value = CInt(Opt.AlphaBackColorInLabel)
+            .NumericUpDown1.Value = Opt.AlphaBackColorInLabel
             .CheckBox14.Checked = Opt.AllowDrawBackColorInLabel
             .CheckBox21.Checked = Opt.FixSizeFont
             .ComboBox8.SelectedIndex = Opt.CB8

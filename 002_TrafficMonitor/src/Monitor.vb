@@ -348,13 +348,13 @@ Partial Friend Class Monitor
     Private Sub Monitor_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The width is capped at 1600 pixels before the work area limit is applied.
         If Me.Width > 1600 Then
-            Me.Width() = 1600
+            Me.Width = 1600
         End If
 
         Dim tempDelta As Integer
         ' For example, NUD12 = 3 gives tempDelta 10, so on a 1280-pixel work area the width is set
         ' to 1268.
-        tempDelta = CInt(Opt.NUD12 + 2) * 2
+        tempDelta = (Opt.NUD12 + 2) * 2
         If Me.Width > (Screen.PrimaryScreen.WorkingArea.Width - tempDelta) Then Me.Width = Screen.PrimaryScreen.WorkingArea.Width - tempDelta - 2
         If Me.Height > Screen.PrimaryScreen.WorkingArea.Height - tempDelta Then Me.Height = Screen.PrimaryScreen.WorkingArea.Height - tempDelta - 2
         ' CalculateHeightFont clears NotResizeForm, so the flag suppresses only one resize.
