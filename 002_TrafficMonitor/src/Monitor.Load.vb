@@ -244,7 +244,7 @@ Partial Class Monitor
 
         DelayHideNIPlaceGraph = 9
         ' Resetting to False gives this loop its own single retry, independent of the one above.
-        repeatLoad = Nothing
+        repeatLoad = False
         Do While True
             ' A retry, including one from the Remote reads below, restarts here and runs
             ' LoadOptions and LoadOrSaveCurrentReportValue again.
@@ -372,11 +372,11 @@ Partial Class Monitor
         ' IsDamaged is written True on every start below, so a True value read here means the
         ' previous run did not clear it.
         If CBool(XMLres.MainNode.GetValue("ProgramWork", "IsDamaged", False)) Then
-            TextMessage(0 - 2, Res.GetString("3", Lang_G))
+            TextMessage(-2, Res.GetString("3", Lang_G))
             PlaySound(Application.StartupPath & "\Sounds\1.wav")
         End If
 
-        repeatLoad = Nothing
+        repeatLoad = False
         Do While True
             Try
                 ' The flag is set after the check above, so this run's own value does not trigger
