@@ -136,7 +136,7 @@ Partial Class Monitor
                     Node.SetValue(SectionName, WM_ASM & Convert.ToString(i), Opt.WM_AllowSoundMessages(i))
                     Node.SetValue(SectionName, WM_Path & Convert.ToString(i), Opt.WM_PathSounds(i))
                     Node.SetValue(SectionName, WM_ATM & Convert.ToString(i), Opt.WM_AllowTextMessages(i))
-                    Node.SetValue(SectionName, "ColorSchemes" & Convert.ToString(i), Opt.WM_ColorSchemes(i))
+                    Node.SetValue(SectionName, WM_CS & Convert.ToString(i), Opt.WM_ColorSchemes(i))
                     Node.SetValue(SectionName, WM_Value & Convert.ToString(i), Opt.WM_SaveValues(i))
                 Next
                 SectionName = PageName & "4.1"
