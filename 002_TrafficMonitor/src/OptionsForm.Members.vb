@@ -24,7 +24,7 @@ Partial Friend Class OptionsForm
     Private EraseAllColorSettings, EraseAllMessages, EraseMT, EraseTrafficLabel, EraseMark, EraseMaxValues As Boolean
     Private DeleteReportFile, EraseReportFile As Boolean
 
-    ''' <summary> Sizes of the ComboBox13 colour groups, the same as in CalculateIndex. </summary>
+    ''' <summary> Sizes of the ComboBox13 colour groups. </summary>
     Private Shared ReadOnly ColorGroupSizes() As Integer = New Integer() {1, 17, 10, 19, 2, 5, 6, 3, 5, 6, 3}
 
     ''' <summary> Item of ListBox1/ListBox2: an OSD counter. A value type, so one instance can be

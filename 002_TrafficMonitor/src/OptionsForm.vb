@@ -14,9 +14,8 @@ Partial Friend Class OptionsForm
         ' offset of that group's first item. For example, with group index 2 the offset is 1 + 17
         ' = 18, plus the ComboBoxEx1 index. ComboBox13 may have at most 11 entries; with no
         ' selection (-1) the offset is 0.
-        Dim Indexes() As Integer = New Integer() {1, 17, 10, 19, 2, 5, 6, 3, 5, 6, 3}
         For i = 0 To ComboBox13.SelectedIndex - 1
-            CalculateIndex += Indexes(i)
+            CalculateIndex += ColorGroupSizes(i)
         Next
         Return CalculateIndex + ComboBoxEx1.SelectedIndex
     End Function
