@@ -286,7 +286,7 @@ Partial Friend Class OptionsForm
         ' whatever the user picks.
         Monitor.Log.WriteErrorLogFile(e.Exception)
         Monitor.Log.WriteEntry(System.Windows.Forms.Application.ProductName, e.Exception, EventLogEntryType.Error)
-        Dim DR As DialogResult = Dialogs.BugDialog.ShowDialog(e.Exception, "Bug report from TrafficMonitor v" & Convert.ToString(System.Windows.Forms.Application.ProductVersion))
+        Dim DR As DialogResult = Dialogs.BugDialog.ShowDialog(e.Exception, "Bug report from TrafficMonitor v" & System.Windows.Forms.Application.ProductVersion)
         If DR = DialogResult.Abort Then
             ' Closed before End, since End stops the program at once and runs no later cleanup.
             Monitor.Mutex.Close()
