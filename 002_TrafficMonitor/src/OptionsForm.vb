@@ -323,12 +323,10 @@ Partial Friend Class OptionsForm
         ListView1.Columns(0).Text = Monitor.Res.GetString("15", "REPORT")
         ListView1.BeginUpdate()
 
-        Dim CountOfValues As Integer
         Dim ReportArr As ArrayList
         If refMonitor.LoadReport(ReportArr) Then
             Dim ReportValue As Monitor.ReportValueStructure
-            CountOfValues = ReportArr.Count - 1
-            For i As Integer = 0 To CountOfValues
+            For i As Integer = 0 To ReportArr.Count - 1
                 ReportValue = ReportArr(i)
                 ' A row is kept only for the chosen day, compared by long date string. When
                 ' HideNothingDate is set it also needs (DL + UL) \ 8 to reach NUD21; for example
