@@ -7,10 +7,8 @@ Imports System.Threading.Thread
 Imports System.Drawing.Drawing2D
 Imports System.Runtime.InteropServices
 Imports System.Collections.Specialized
-Imports VB = Microsoft.VisualBasic
 Imports System.IO
 
-Imports MMV = mmvLibrary
 Imports mmvLibrary.HelperClasses
 Imports mmvLibrary.Windows.Forms
 Imports mmvLibrary.Windows
@@ -111,7 +109,7 @@ Partial Class Monitor
         ' The names are kept while InfTip exists. LoadNameCounters reloads them only when
         ' NameCounters is Nothing.
         If InfTip Is Nothing Then NameCounters = Nothing
-        MMV.HelperClasses.Helper.FreeMemory()
+        mmvLibrary.HelperClasses.Helper.FreeMemory()
     End Sub
 
 #End Region
@@ -783,7 +781,7 @@ CreationXML:
         MenuItems = Nothing
     End Sub
 
-    Private Sub CM_Ex_SelectedItem(ByVal sender As Object, ByVal e As MMV.mmvContextMenu.MenuItem)
+    Private Sub CM_Ex_SelectedItem(ByVal sender As Object, ByVal e As mmvLibrary.mmvContextMenu.MenuItem)
         Select Case e.Index
             Case 0
                 SI(Convert.ToInt32(e.Checked))
