@@ -7,13 +7,6 @@ Imports mmvLibrary.HelperClasses
 
 Partial Class Monitor
     Inherits mmvLibrary.Windows.Forms.Form
-    'Строковые переменные:
-    'Переменные под элементы контроля:
-    'Переменные под компоненты:
-    'Дополнительные переменные:
-    'СЕКЦИЯ ЭКЗЕМПЛЯРОВ ФОРМ И ДИАЛОГОВЫХ ОКОН:
-    'Переменные с информацией о системе (счетчики, источники Event Log и прочее.):
-    'Часы:
 
     Private Sub NotifyIcons_1_2_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles NotifyIcon1.MouseMove, NotifyIcon2.MouseMove
         If InterfacesIsNothing Then
