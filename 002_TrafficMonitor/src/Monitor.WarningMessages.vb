@@ -118,7 +118,7 @@ Partial Class Monitor
         End If
     End Sub
 
-    Private Sub WarningMessage_Taimer_Elapsed(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub WarningMessage_Timer_Elapsed(ByVal sender As Object, ByVal e As System.EventArgs)
         If Not WarningMessageIsShow Then
             ' Each 10 ms tick moves the window 20 pixels left. The top edge sits at NUD20 percent
             ' of the working-area height, using integer division: with a height of 1000 and NUD20
@@ -267,7 +267,7 @@ Partial Class Monitor
             End With
             WarningMessage_Timer = New System.Windows.Forms.Timer
             WarningMessage_Timer.Interval = 10
-            AddHandler WarningMessage_Timer.Tick, AddressOf WarningMessage_Taimer_Elapsed
+            AddHandler WarningMessage_Timer.Tick, AddressOf WarningMessage_Timer_Elapsed
             WarningMessage_Timer.Start()
         End If
     End Sub
