@@ -477,7 +477,7 @@ Partial Class Monitor
     ''' one-line mode, 0–3 otherwise. All other entries are always kept. Order is preserved.
     ''' </summary>
     Friend Sub SearghCounterIndexInOSD_CountersQueue()
-        Dim _1 As Boolean
+        Dim Found As Boolean
         Dim I As Integer
         Dim II As Integer
         Dim StartIndex As Integer
@@ -488,20 +488,20 @@ Partial Class Monitor
             StartIndex = 0
         End If
         For I = 0 To Opt.OSD_CountersQueue.Length - 1
-            _1 = False
+            Found = False
             'Проверка на отсутствие значения в сочитании событий OSD.Уведомления выключены И OSD Отключён
             If Opt.OSD_CountersQueue(I) > 6 AndAlso Opt.OSD_CountersQueue(I) < 10 OrElse Opt.OSD_CountersQueue(I) > 15 Then
                 For II = StartIndex To 3
                     If Label(II).SelectedCounterIndex = Opt.OSD_CountersQueue(I) Then
-                        _1 = True
+                        Found = True
                         Exit For
                     End If
                 Next
             Else
-                _1 = True
+                Found = True
             End If
             'Оставляем только найденные счётчики
-            If _1 Then
+            If Found Then
                 If NewOSD_CountersQueue Is Nothing Then
                     ReDim NewOSD_CountersQueue(0)
                 Else

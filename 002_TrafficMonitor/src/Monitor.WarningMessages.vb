@@ -315,17 +315,17 @@ Partial Class Monitor
             .Item(11).Checked = Opt.ShowMaxValueInQueue
         End With
         CM_FastChangeLanguages.MenuItems.Items.Clear()
-        Dim ALN() As String = Res.GetAllLanguageNames
+        Dim LanguageNames() As String = Res.GetAllLanguageNames
         Dim I As Integer, ImagePath As String, Img As Image
-        For I = 0 To ALN.Length - 1
-            ImagePath = Application.StartupPath & "\Language\" & ALN(I) & ".ico"
+        For I = 0 To LanguageNames.Length - 1
+            ImagePath = Application.StartupPath & "\Language\" & LanguageNames(I) & ".ico"
             If System.IO.File.Exists(ImagePath) Then
                 Img = Image.FromFile(ImagePath.Replace("\"c, System.IO.Path.DirectorySeparatorChar))
             Else
                 Img = Nothing
             End If
-            CM_FastChangeLanguages.MenuItems.Items.Add(ALN(I), Img)
-            If Res.SelectedNameLanguage = ALN(I) Then
+            CM_FastChangeLanguages.MenuItems.Items.Add(LanguageNames(I), Img)
+            If Res.SelectedNameLanguage = LanguageNames(I) Then
                 CM_FastChangeLanguages.MenuItems.Items(I).BackColor = Color.FromArgb(80, Color.Lime)
             End If
         Next
