@@ -54,8 +54,7 @@ START:
     Friend Function ColorScheme_VerifyExistName(ByVal Name As String) As String
         Dim MNames() As String = Me.CS_XMLres.MainNode.GetAllNamespaceNames
         If MNames Is Nothing Then Return ""
-        Dim count_names As Integer = MNames.Length - 1
-        For Index As Integer = 0 To count_names
+        For Index As Integer = 0 To MNames.Length - 1
             If Name = MNames(Index) Then Return Name
         Next
         Return ""
@@ -76,8 +75,7 @@ START:
         Dim Namespace_ As mmvLibrary.HelperClasses.XMLResourceNode = Me.CS_XMLres.MainNode.NamespaceNode(Name)
         ' The loop bound comes from Colors. If Colors grows, DefaultColors must grow with it, or
         ' the default lookup throws IndexOutOfRangeException.
-        Dim count As Integer = CSC.Colors.Length - 1
-        For Index As Integer = 0 To count
+        For Index As Integer = 0 To CSC.Colors.Length - 1
             CSC.Colors(Index) = CType(Namespace_.GetValue(Path, Convert.ToString(Index), Me.ColorSchema_ColorByDefault(Index)), Color)
         Next
         Return CSC
