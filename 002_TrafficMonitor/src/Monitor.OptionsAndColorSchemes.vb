@@ -14,7 +14,6 @@ Partial Class Monitor
         Dim Retried As Boolean
 START:
         Try
-            Me.CS_XMLres = New mmvLibrary.HelperClasses.XMLResource
             Me.CS_XMLres = New mmvLibrary.HelperClasses.XMLResource(Application.StartupPath)
             Me.CS_XMLres.AutoSave = False
             Me.CS_XMLres.Create("ColorSchemes", "Traffic_Monitor_ColorSchemes", _

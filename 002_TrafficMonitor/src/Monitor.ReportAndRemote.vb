@@ -623,7 +623,6 @@ Partial Class Monitor
         Dim ReCreationXML As Boolean
 CreationXML:
         Try
-            XMLres = New XMLResource
             XMLres = New XMLResource(Application.StartupPath)
             XMLres.AutoSave = False
             XMLres.Create("Config", "Traffic_Monitor_ConfigFile", "This file is necessary for preservation of your options, do not delete it!", False)
