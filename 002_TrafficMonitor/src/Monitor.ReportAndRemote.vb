@@ -712,13 +712,8 @@ CreationXML:
                 End If
             End If
         Next
-        If Connected Then
-            RemoteConnected = True
-            EF()
-        Else
-            RemoteConnected = False
-            EF()
-        End If
+        RemoteConnected = Connected
+        EF()
     End Sub
 
     Private Sub EF()
@@ -777,7 +772,6 @@ CreationXML:
         ' Item 0 stands for images and item 1 for Flash.
         MenuItems(0).Checked = SI(-1)
         MenuItems(1).Checked = SF(-1)
-        MenuItems = Nothing
     End Sub
 
     Private Sub CM_Ex_SelectedItem(ByVal sender As Object, ByVal e As mmvLibrary.mmvContextMenu.MenuItem)
