@@ -212,7 +212,7 @@ Partial Class Monitor
             Dim sb1 As New SpecButton
             With sb1
                 ._Top = 2
-                ._Text = CStr(ChrW(114))
+                ._Text = ChrW(114)
                 ._ToolTipText = Res.GetString("41", Lang_TT)
                 ._DrawBackground = True
             End With
