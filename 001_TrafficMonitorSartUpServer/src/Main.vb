@@ -67,7 +67,6 @@ Public Class main
         ' A failed load is retried once. ANS marks the retry, and a second failure is logged and
         ' rethrown.
         Try
-            XMLres = New mmvLibrary.HelperClasses.XMLResource
             XMLres = New mmvLibrary.HelperClasses.XMLResource(Application.StartupPath)
             XMLres.AutoSave = False
             XMLres.Create("Config", "Traffic_Monitor_ConfigFile", "This file is necessary for preservation of your options, do not delete it!", False)
@@ -94,6 +93,6 @@ Public Class main
         Log.WriteEntry(Application.ProductName, e.Exception, EventLogEntryType.Error)
 
         ' Choosing Abort in the bug dialog ends the whole process.
-        If mmvLibrary.Dialogs.BugDialog.ShowDialog(e.Exception, "Bug report from TrafficMonitorStartUpServer v" & Convert.ToString(Application.ProductVersion)) = DialogResult.Abort Then End
+        If mmvLibrary.Dialogs.BugDialog.ShowDialog(e.Exception, "Bug report from TrafficMonitorStartUpServer v" & Application.ProductVersion) = DialogResult.Abort Then End
     End Sub
 End Class
