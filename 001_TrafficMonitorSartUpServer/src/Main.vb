@@ -61,10 +61,10 @@ Public Class main
 
     Private Shared Sub CreateXMLres()
 
-        Dim ANS As Boolean
+        Dim Retried As Boolean
 
 1:
-        ' A failed load is retried once. ANS marks the retry, and a second failure is logged and
+        ' A failed load is retried once. Retried marks the retry, and a second failure is logged and
         ' rethrown.
         Try
             XMLres = New mmvLibrary.HelperClasses.XMLResource(Application.StartupPath)
@@ -73,8 +73,8 @@ Public Class main
             XMLres.ActiveResourceName = "Config"
         Catch ex As Exception
             MsgBox("Mistake of a format or file Config.xml it is damaged. All options will be established by default values.", MsgBoxStyle.Exclamation)
-            If ANS = False Then
-                ANS = True
+            If Retried = False Then
+                Retried = True
                 Log.WriteEntry(Application.ProductName, ex, EventLogEntryType.Error)
                 GoTo 1
             Else
