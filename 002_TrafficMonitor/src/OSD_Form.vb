@@ -138,12 +138,12 @@ Class OSD_Form
                 ' SF is shared by both columns, so its alignment must be set before each
                 ' DrawString.
                 SF.Alignment = StringAlignment.Far
-                Dim RectF As New RectangleF(CSng(pWidth), CSng(pHeight + i * Me.Font.Height), CSng(ValueOffset), CSng(Me.Font.Height))
+                Dim RectF As New RectangleF(pWidth, pHeight + i * Me.Font.Height, ValueOffset, Me.Font.Height)
 
                 pevent.Graphics.DrawString(NameCounters(i), Me.Font, tNCBrush, RectF, SF)
 
                 SF.Alignment = StringAlignment.Near
-                RectF = New RectangleF(CSng(ValueOffset + pWidth), CSng(pHeight + i * Me.Font.Height), CSng(Me.Width - ValueOffset), CSng(Me.Font.Height))
+                RectF = New RectangleF(ValueOffset + pWidth, pHeight + i * Me.Font.Height, Me.Width - ValueOffset, Me.Font.Height)
 
                 pevent.Graphics.DrawString(Values(i), Me.Font, tVBrush, RectF, SF)
 
