@@ -92,8 +92,8 @@ Class OSD_Form
             tempSB = New SolidBrush(refMonitor.Opt.Colors(68))
             pevent.Graphics.FillRectangle(tempSB, Rect)
 
-            Dim BorderColor As New Pen(refMonitor.Opt.Colors(71))
-            pevent.Graphics.DrawRectangle(BorderColor, Rect)
+            Dim BorderPen As New Pen(refMonitor.Opt.Colors(71))
+            pevent.Graphics.DrawRectangle(BorderPen, Rect)
 
             ' Punches a transparent notch around the glyph. With pWidth = 10 this is a 12x12
             ' square, and the two lines below draw its edges from (5,12)-(12,12) and
@@ -101,8 +101,8 @@ Class OSD_Form
             tempSB = New SolidBrush(Color.FromArgb(1, 1, 1))
             pevent.Graphics.FillRectangle(tempSB, 0, 0, pWidth + 2, pHeight + 2)
 
-            pevent.Graphics.DrawLine(BorderColor, pWidth \ 2, pHeight + 2, pWidth + 2, pHeight + 2)
-            pevent.Graphics.DrawLine(BorderColor, pWidth + 2, pHeight \ 2, pWidth + 2, pHeight + 2)
+            pevent.Graphics.DrawLine(BorderPen, pWidth \ 2, pHeight + 2, pWidth + 2, pHeight + 2)
+            pevent.Graphics.DrawLine(BorderPen, pWidth + 2, pHeight \ 2, pWidth + 2, pHeight + 2)
 
         End If
 
@@ -117,9 +117,9 @@ Class OSD_Form
             tempSB = New SolidBrush(refMonitor.Opt.Colors(72))
             pevent.Graphics.FillRectangle(tempSB, 1, 1, 9, 9)
 
-            Dim BorderColor As New Pen(refMonitor.Opt.Colors(73))
+            Dim BorderPen As New Pen(refMonitor.Opt.Colors(73))
 
-            pevent.Graphics.DrawRectangle(BorderColor, 0, 0, 10, 10)
+            pevent.Graphics.DrawRectangle(BorderPen, 0, 0, 10, 10)
             tempSB = New SolidBrush(refMonitor.Opt.Colors(73))
             pevent.Graphics.DrawString(Convert.ToChar(176), tFont, tempSB, -2, 0)
 
@@ -436,11 +436,11 @@ Class OSD_Form
                 Case 2 : tempSB = New SolidBrush(refMonitor.Opt.Colors(70))
             End Select
 
-            Dim BorderColor As New Pen(Color.Black)
+            Dim BorderPen As New Pen(Color.Black)
 
             ' The swatch fits inside the 30 px text offset set for this menu, with the fill inset
             ' 1 px inside the outline.
-            e.Graphics.DrawRectangle(BorderColor, 5, e.Rectangle.Top + 3, 26, 11)
+            e.Graphics.DrawRectangle(BorderPen, 5, e.Rectangle.Top + 3, 26, 11)
             e.Graphics.FillRectangle(tempSB, 6, e.Rectangle.Top + 4, 25, 10)
 
         End If
