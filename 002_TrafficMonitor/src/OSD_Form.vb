@@ -491,15 +491,11 @@ Class OSD_Form
 
         tempCD.FullOpen = True
 
-        Dim tempcColor As Color
-
         Select Case e.Index
-            Case 0 : tempcColor = refMonitor.Opt.Colors(68)
-            Case 1 : tempcColor = refMonitor.Opt.Colors(69)
-            Case 2 : tempcColor = refMonitor.Opt.Colors(70)
+            Case 0 : tempCD.Color = refMonitor.Opt.Colors(68)
+            Case 1 : tempCD.Color = refMonitor.Opt.Colors(69)
+            Case 2 : tempCD.Color = refMonitor.Opt.Colors(70)
         End Select
-
-        tempCD.Color = tempcColor
 
         ' Cancel keeps the old colour and applies nothing.
         If tempCD.ShowDialog = System.Windows.Forms.DialogResult.Cancel Then tempCD.Dispose() : Exit Sub
