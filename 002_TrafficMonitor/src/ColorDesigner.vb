@@ -99,10 +99,8 @@ Public Class ColorDesigner
     Private refColorSchemeName As String
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-        Dim g As Graphics = e.Graphics
-
         'Erase background
-        g.SetClip(New Rectangle(0, 0, Me.Width, 125), CombineMode.Intersect)
+        e.Graphics.SetClip(New Rectangle(0, 0, Me.Width, 125), CombineMode.Intersect)
 
         Dim sf As New StringFormat
         Dim br As New SolidBrush(Colors(8))
@@ -141,9 +139,7 @@ Public Class ColorDesigner
         e.Graphics.DrawString("TrafficMonitor", fnt, br, 32, 2)
 
         'Draw Version-info
-        Dim r As RectangleF
-        r = New RectangleF(524, 25, 30, 12)
-        Dim rf As RectangleF = r
+        Dim rf As New RectangleF(524, 25, 30, 12)
         br = New SolidBrush(Color.FromArgb(150, Colors(4)))
         e.Graphics.FillRectangle(br, rf)
         br = New SolidBrush(Colors(5))
@@ -152,8 +148,7 @@ Public Class ColorDesigner
         e.Graphics.DrawString("2", Me.Font, br, rf, sf)
 
         'Draw test-text
-        r = New RectangleF(80, 30, 462, 78)
-        rf = r
+        rf = New RectangleF(80, 30, 462, 78)
         sf.Alignment = StringAlignment.Near
         sf.LineAlignment = StringAlignment.Center
         br = New SolidBrush(Colors(6))
