@@ -62,8 +62,7 @@ Partial Friend Class Monitor
                 ' The current arguments follow after a space, and TrimEnd drops that space
                 ' when there are none.
                 Path = Application.StartupPath & "\" & PName.Replace(" ", "") & "StartUpServer.exe"
-                Dim Param As String = Command() 'Command$ for vb6
-                Path &= " " & Param
+                Path &= " " & Command() 'Command$ for vb6
 
                 RegKey.SetValue(PName, Path.TrimEnd)
             End If
@@ -237,7 +236,7 @@ Partial Friend Class Monitor
             If Not Diagnostics.PerformanceCounterCategory.Exists(NI) Then
                 ' A missing "Network Interface" category ends the process after the message.
                 ' End skips normal form shutdown.
-                MsgBox(Res.GetString("22", Lang_G), 16)
+                MsgBox(Res.GetString("22", Lang_G), MsgBoxStyle.Critical)
                 Mutex.Close()
                 End
             End If
@@ -293,8 +292,8 @@ Partial Friend Class Monitor
                 ' The tempC0 and tempC1 baselines are seeded only on the first call, so a
                 ' later interface switch does not reset them.
                 If FistInitCounters = 0 Then
-                    tempC0 = CLng(Counters(0).RawValue)
-                    tempC1 = CLng(Counters(1).RawValue)
+                    tempC0 = Counters(0).RawValue
+                    tempC1 = Counters(1).RawValue
                 End If
                 InterfacesIsNothing = False
                 OffsetValueCV12 = Counters(0).RawValue
