@@ -490,16 +490,16 @@ Partial Friend Class Monitor
             Next
 
             For WMC_Index = 8 To 9
-                Dim bl_SaveTime As Boolean = False
+                Dim TimeIsReached As Boolean = False
                 If WMC_Index = 8 Then
                     ' The test is exact equality, so it fires on every tick where the elapsed
                     ' seconds since the WMC baseline equal the setting. For example, 1:00:05
                     ' is 3605 seconds.
-                    If (GTimeHour * 3600 + GTimeMinute * 60 + GTimeSecond) - WMC(8) = Opt.WM_SaveValues(8) Then bl_SaveTime = True
+                    If (GTimeHour * 3600 + GTimeMinute * 60 + GTimeSecond) - WMC(8) = Opt.WM_SaveValues(8) Then TimeIsReached = True
                 Else
-                    If (MTimeHour * 3600 + MTimeMinute * 60 + MTimeSecond) - WMC(9) = Opt.WM_SaveValues(9) Then bl_SaveTime = True
+                    If (MTimeHour * 3600 + MTimeMinute * 60 + MTimeSecond) - WMC(9) = Opt.WM_SaveValues(9) Then TimeIsReached = True
                 End If
-                If bl_SaveTime Then
+                If TimeIsReached Then
                     ' These messages come from the GLOBAL section, keys "14" and "15".
                     If Opt.WM_AllowTextMessages(WMC_Index) Then Me.TextMessage(WMC_Index, Res.GetString(Convert.ToString(WMC_Index + 6), Opt.WM_SaveValues(WMC_Index), Lang_G))
                     If Opt.WM_AllowSoundMessages(WMC_Index) Then Me.PlaySound(Opt.WM_PathSounds(WMC_Index))
