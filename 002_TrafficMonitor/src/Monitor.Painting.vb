@@ -267,7 +267,6 @@ Partial Class Monitor
         Dim Value_UL As Double
         Dim stringF As StringFormat
         Dim pstring As String
-        Dim tempRect As Rectangle
         Dim uniRect As Rectangle
         Dim B1 As Integer
         Dim B2 As Integer
@@ -308,8 +307,7 @@ Partial Class Monitor
         ' makes the graph fill the client area less a 2-pixel margin.
         If Opt.ViewGWindow <> 1 Then
             If Opt.ForbidRestrictionRegion Then
-                tempRect = New Rectangle(2, 2, Me.Width - 5, Me.Height - 5)
-                uniRect = tempRect
+                uniRect = New Rectangle(2, 2, Me.Width - 5, Me.Height - 5)
             Else
                 If Opt.ViewGWindow > 0 Then
                     ptr = New SolidBrush(Opt.Colors(0))
