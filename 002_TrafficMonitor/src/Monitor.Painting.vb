@@ -257,7 +257,7 @@ Partial Class Monitor
         Dim p2 As Pen
         Dim DL As Int64
         Dim UL As Int64
-        Dim pointsPoligons() As Point
+        Dim pointsPolygons() As Point
         Dim rectF1 As RectangleF
         Dim Value_string_1 As String
         Dim Value_string_2 As String
@@ -423,15 +423,15 @@ Partial Class Monitor
             Else
                 ' The triangle spans Top + 2 to Top + 15, hence the height check.
                 If RemoteConnected AndAlso Opt.ShowRemoteConnected AndAlso rectLabelMiddle.Height > 16 Then
-                    ReDim pointsPoligons(2)
+                    ReDim pointsPolygons(2)
 
-                    pointsPoligons(0) = New Point(rectLabelMiddle.Width - 17, rectLabelMiddle.Top + 15)
-                    pointsPoligons(1) = New Point(rectLabelMiddle.Width - 10, rectLabelMiddle.Top + 2)
-                    pointsPoligons(2) = New Point(rectLabelMiddle.Width - 3, rectLabelMiddle.Top + 15)
+                    pointsPolygons(0) = New Point(rectLabelMiddle.Width - 17, rectLabelMiddle.Top + 15)
+                    pointsPolygons(1) = New Point(rectLabelMiddle.Width - 10, rectLabelMiddle.Top + 2)
+                    pointsPolygons(2) = New Point(rectLabelMiddle.Width - 3, rectLabelMiddle.Top + 15)
                     SB = New SolidBrush(Opt.Colors(16))
-                    pevent.Graphics.FillPolygon(SB, pointsPoligons)
+                    pevent.Graphics.FillPolygon(SB, pointsPolygons)
                     p = New Pen(Opt.Colors(17))
-                    pevent.Graphics.DrawPolygon(p, pointsPoligons)
+                    pevent.Graphics.DrawPolygon(p, pointsPolygons)
                     p = New Pen(Opt.Colors(15), 2)
                     pevent.Graphics.DrawLine(p, rectLabelMiddle.Width - 10, rectLabelMiddle.Top + 6, rectLabelMiddle.Width - 10, rectLabelMiddle.Top + 11)
                     pevent.Graphics.DrawLine(p, rectLabelMiddle.Width - 10, rectLabelMiddle.Top + 12, rectLabelMiddle.Width - 10, rectLabelMiddle.Top + 14)
@@ -485,23 +485,23 @@ Partial Class Monitor
                 If rectLabelMiddle.Height > 28 Then 'DL
                     SB = New SolidBrush(Opt.Colors(8))
                     pevent.Graphics.DrawString(Value_string_1, Me.Font, SB, 15, rectLabelMiddle.Top + 15)
-                    ReDim pointsPoligons(2)
-                    pointsPoligons(0) = New Point(5, rectLabelMiddle.Top + 18)
-                    pointsPoligons(1) = New Point(9, rectLabelMiddle.Top + 26)
-                    pointsPoligons(2) = New Point(13, rectLabelMiddle.Top + 18)
+                    ReDim pointsPolygons(2)
+                    pointsPolygons(0) = New Point(5, rectLabelMiddle.Top + 18)
+                    pointsPolygons(1) = New Point(9, rectLabelMiddle.Top + 26)
+                    pointsPolygons(2) = New Point(13, rectLabelMiddle.Top + 18)
                     p = New Pen(SB)
-                    pevent.Graphics.DrawPolygon(p, pointsPoligons)
+                    pevent.Graphics.DrawPolygon(p, pointsPolygons)
                 End If
 
                 If rectLabelMiddle.Height > 16 Then 'UL
                     SB = New SolidBrush(Opt.Colors(7))
                     pevent.Graphics.DrawString(Value_string_2, Me.Font, SB, 15, rectLabelMiddle.Top + 3)
-                    ReDim pointsPoligons(2)
-                    pointsPoligons(0) = New Point(5, rectLabelMiddle.Top + 13)
-                    pointsPoligons(1) = New Point(9, rectLabelMiddle.Top + 5)
-                    pointsPoligons(2) = New Point(13, rectLabelMiddle.Top + 13)
+                    ReDim pointsPolygons(2)
+                    pointsPolygons(0) = New Point(5, rectLabelMiddle.Top + 13)
+                    pointsPolygons(1) = New Point(9, rectLabelMiddle.Top + 5)
+                    pointsPolygons(2) = New Point(13, rectLabelMiddle.Top + 13)
                     p = New Pen(SB)
-                    pevent.Graphics.DrawPolygon(p, pointsPoligons)
+                    pevent.Graphics.DrawPolygon(p, pointsPolygons)
                 End If
             End If
             ' Every scale change restarts the counter at 0. The scale panel shows while the
