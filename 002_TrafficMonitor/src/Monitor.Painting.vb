@@ -13,10 +13,9 @@ Partial Class Monitor
 
     ''' <summary>
     ''' Paints both 16x16 tray gauges onto the shared NI_Place bitmap and also drives hiding the
-    ''' window at idle. Counter_DL and Counter_UL here are the Int64 parameters, which shadow the
-    ''' PerformanceCounter fields of the same names.
+    ''' window at idle. Value_DL and Value_UL are the current download and upload rates.
     ''' </summary>
-    Private Sub SetNotifyIcon(ByVal Counter_DL As Int64, ByVal Counter_UL As Int64)
+    Private Sub SetNotifyIcon(ByVal Value_DL As Int64, ByVal Value_UL As Int64)
 
         Try
             If Not NI_PlaceGraph Is Nothing Then NI_PlaceGraph.Dispose()
@@ -24,7 +23,7 @@ Partial Class Monitor
 
             ' A zero previous sample leaves no baseline to compare against, so the DL gauge shows
             ' all bars dim. 16 is above every row in the loop.
-            If NI_SaveCST_CV1 = 0 OrElse Counter_DL < Opt.NUD15 Then
+            If NI_SaveCST_CV1 = 0 OrElse Value_DL < Opt.NUD15 Then
                 NI_tempInt2 = 16
                 ' Idle DL ticks add one here, and idle UL ticks add one more when the CST gauge is
                 ' on. Active DL takes one off, while active UL resets it to 0. The gauges switch
@@ -42,27 +41,27 @@ Partial Class Monitor
                 End If
             Else
                 'invert position
-                NI_tempInt2 = (15 - ((NI_SaveCST_CV1 * 5) \ Counter_DL) * 2)
+                NI_tempInt2 = (15 - ((NI_SaveCST_CV1 * 5) \ Value_DL) * 2)
                 If DelayHideNIPlaceGraph > 0 Then DelayHideNIPlaceGraph -= 1
                 If IsWindowHideAutomaticaly Then
                     DelayHideWindow = 0
                     Me.Show()
                 End If
             End If
-            NI_SaveCST_CV1 = Counter_DL
+            NI_SaveCST_CV1 = Value_DL
 
             If Opt.NI_CST > 0 Then
                 'calculate progress UL
-                If NI_SaveCST_CV2 = 0 OrElse Counter_UL < Opt.NUD15 Then
+                If NI_SaveCST_CV2 = 0 OrElse Value_UL < Opt.NUD15 Then
                     NI_tempInt3 = 16
                     DelayHideNIPlaceGraph += 1
                 Else
                     'invert position
-                    NI_tempInt3 = (15 - ((NI_SaveCST_CV2 * 5) \ Counter_UL) * 2)
+                    NI_tempInt3 = (15 - ((NI_SaveCST_CV2 * 5) \ Value_UL) * 2)
                     DelayHideNIPlaceGraph = 0
 
                 End If
-                NI_SaveCST_CV2 = Counter_UL
+                NI_SaveCST_CV2 = Value_UL
 
                 'draw needle
                 With NI_PlaceGraph
@@ -127,14 +126,14 @@ Partial Class Monitor
 
             If Opt.NI_ICT > 0 Then
                 'calculate progress DL
-                If NI_SaveICT_CV1 = 0 OrElse Counter_DL < Opt.NUD15 Then
+                If NI_SaveICT_CV1 = 0 OrElse Value_DL < Opt.NUD15 Then
                     NI_tempInt2 = 8
                 Else
                     ' Example: previous 1000, current 1000 gives 5 + 3 - 0 = 8, the middle row;
                     ' current 2000 gives (1000 * 5) \ 2000 = 2, so 5 + 3 - 6 = 2, the top row;
                     ' current 500 gives -5, so 23, clamped to 14. Each step moves three pixels, so
                     ' every result lands on one of the loop rows 14, 11, 8, 5 or 2.
-                    NI_tempInt2 = 5 + (3 - (((Counter_DL - NI_SaveICT_CV1) * 5) \ Counter_DL) * 3)
+                    NI_tempInt2 = 5 + (3 - (((Value_DL - NI_SaveICT_CV1) * 5) \ Value_DL) * 3)
                     If NI_tempInt2 < 2 Then
                         NI_tempInt2 = 2
                     ElseIf NI_tempInt2 > 14 Then
@@ -144,17 +143,17 @@ Partial Class Monitor
                 NI_SaveICT_CV1 = CV(1)
 
                 'calculate progress UL
-                If NI_SaveICT_CV2 = 0 OrElse Counter_UL < Opt.NUD15 Then
+                If NI_SaveICT_CV2 = 0 OrElse Value_UL < Opt.NUD15 Then
                     NI_tempInt3 = 8
                 Else
-                    NI_tempInt3 = 5 + (3 - (((Counter_UL - NI_SaveICT_CV2) * 5) \ Counter_UL) * 3)
+                    NI_tempInt3 = 5 + (3 - (((Value_UL - NI_SaveICT_CV2) * 5) \ Value_UL) * 3)
                     If NI_tempInt3 < 2 Then
                         NI_tempInt3 = 2
                     ElseIf NI_tempInt3 > 14 Then
                         NI_tempInt3 = 14
                     End If
                 End If
-                NI_SaveICT_CV2 = Counter_UL
+                NI_SaveICT_CV2 = Value_UL
 
                 'draw needle
                 With NI_PlaceGraph
