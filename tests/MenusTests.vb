@@ -81,14 +81,14 @@ Imports mmvLibrary.mmvContextMenu
                                             Names.Add(Languages.MenuItems.Items(i).Text)
                                         Next
                                         Dim Marked As Color = Languages.MenuItems.Items(Names.IndexOf("English")).BackColor
-                                        Dim Before As Boolean() = {M.SI(-1), M.SF(-1)}
+                                        Dim Before As Boolean() = {M.IE_ShowImages(-1), M.IE_ShowFlash(-1)}
                                         Pick(M, Ex, 0)
                                         Pick(M, Ex, 1)
-                                        Dim After As Boolean() = {M.SI(-1), M.SF(-1)}
+                                        Dim After As Boolean() = {M.IE_ShowImages(-1), M.IE_ShowFlash(-1)}
                                         Ex.Show(M, Point.Empty)
                                         Dim ExChecks As Boolean() = {Ex.MenuItems.Items(0).Checked, Ex.MenuItems.Items(1).Checked}
                                         Ex.Close()
-                                        M.SI(Convert.ToInt32(Before(0))) : M.SF(Convert.ToInt32(Before(1)))
+                                        M.IE_ShowImages(Convert.ToInt32(Before(0))) : M.IE_ShowFlash(Convert.ToInt32(Before(1)))
                                         Return New Object() {Resizable, Movable, M.AllowMoveWindow, Checks, Names.ToArray(), Marked, Before, After, ExChecks}
                                     End Function)
         Dim XML As New mmvLibrary.HelperClasses.XMLResource(Folder)
@@ -253,7 +253,7 @@ Imports mmvLibrary.mmvContextMenu
                                         Invoke(M, "SetNotifyIcon", 200000L, 200000L)
                                         Dim Busy As Boolean = M.Visible
                                         M.Opt.HideAtIdleTimes = False
-                                        M.Opt.HideWindowInterfasesIsNothing = True
+                                        M.Opt.HideWindowInterfacesIsNothing = True
                                         M.SaveSelectedInterfaceName = "no such interface"
                                         Invoke(M, "ScanTimer_Elapsed", Nothing, EventArgs.Empty)
                                         Dim Lost As Boolean = M.Visible

@@ -69,15 +69,15 @@ Imports Traffic_Monitor
                                             For Each OneLine As Boolean In {False, True}
                                                 M.Opt.IsOneLine = OneLine
                                                 M.Opt.OSD_CountersQueue = New Byte() {1, 7, 16, 3}
-                                                M.SearghCounterIndexInOSD_CountersQueue()
+                                                M.SearchCounterIndexInOSD_CountersQueue()
                                                 Results.Add(M.Opt.OSD_CountersQueue)
                                             Next
                                             Dim Same As Byte() = {1, 2, 14}
                                             M.Opt.OSD_CountersQueue = Same
-                                            M.SearghCounterIndexInOSD_CountersQueue()
+                                            M.SearchCounterIndexInOSD_CountersQueue()
                                             Results.Add(M.Opt.OSD_CountersQueue Is Same)
                                             M.Opt.OSD_CountersQueue = New Byte() {8}
-                                            M.SearghCounterIndexInOSD_CountersQueue()
+                                            M.SearchCounterIndexInOSD_CountersQueue()
                                             Results.Add(M.Opt.OSD_CountersQueue)
                                             M.Opt.IsOneLine = False
                                             Return Results.ToArray()

@@ -183,7 +183,7 @@ Imports Traffic_Monitor
         Quit(M)
     End Sub
 
-    ' EF: on connect it saves both values, turns off only the chosen one and erases the chosen counters; on disconnect
+    ' ApplyRemoteState: on connect it saves both values, turns off only the chosen one and erases the chosen counters; on disconnect
     ' with restore it brings back what was saved, without it turns both on; the timer stops only with both its erase
     ' and stop options.
     <Test()> Public Sub ConnectAndDisconnectApplyTheRemoteOptions()
@@ -193,7 +193,7 @@ Imports Traffic_Monitor
         Dim EF As Action(Of Boolean) = Sub(Connected)
                                            OnUI(M, Sub()
                                                        SetField(M, "RemoteConnected", Connected)
-                                                       Invoke(M, "EF")
+                                                       Invoke(M, "ApplyRemoteState")
                                                    End Sub)
                                        End Sub
         With M.Opt

@@ -289,11 +289,11 @@ Partial Friend Class Monitor
 
                 ' CV(29) takes the raw "Current Bandwidth" value of the chosen interface.
                 CV(29) = Counters(3).RawValue
-                ' The tempC0 and tempC1 baselines are seeded only on the first call, so a
+                ' The BaseValueC0 and BaseValueC1 baselines are seeded only on the first call, so a
                 ' later interface switch does not reset them.
-                If FistInitCounters = 0 Then
-                    tempC0 = Counters(0).RawValue
-                    tempC1 = Counters(1).RawValue
+                If FirstInitCounters = 0 Then
+                    BaseValueC0 = Counters(0).RawValue
+                    BaseValueC1 = Counters(1).RawValue
                 End If
                 InterfacesIsNothing = False
                 OffsetValueCV12 = Counters(0).RawValue
@@ -304,7 +304,7 @@ Partial Friend Class Monitor
             End If
             ' On the first call this overrides the raw-byte offsets set just above with CV(8)
             ' and CV(9).
-            If FistInitCounters = 0 AndAlso Opt.StartUpAutoEraseCV12_CV13 Then
+            If FirstInitCounters = 0 AndAlso Opt.StartUpAutoEraseCV12_CV13 Then
                 SaveLastCV_12 = 0
                 SaveLastCV_13 = 0
                 OffsetValueCV12 = CV(8)
@@ -315,7 +315,7 @@ Partial Friend Class Monitor
             LockCreatePCC = False
         End Try
         ' This runs even if the Try failed, so the first-call branches never run twice.
-        FistInitCounters = 1
+        FirstInitCounters = 1
     End Sub
     Private Sub ScanTimer_Elapsed(ByVal sender As Object, ByVal e As EventArgs)
         ' Every tick after this one runs at 1 second, whatever interval the first tick had.
@@ -362,8 +362,8 @@ Partial Friend Class Monitor
             saveRemoteConnected = RemoteConnected
             Dim RS As String
             If RemoteConnected Then
-                ' RemoteFistInit tells the first connection apart from later reconnections.
-                If RemoteFistInit = 0 Then
+                ' RemoteFirstInit tells the first connection apart from later reconnections.
+                If RemoteFirstInit = 0 Then
                     RS = "21"  'Сервер трафф монитор запущен
                 Else
                     RS = "17" 'На трафф мониторе выполнено переподключение к удаленному серверу
@@ -376,7 +376,7 @@ Partial Friend Class Monitor
             If Opt.AddMessageToLog Then
                 If Opt.WM_AllowTextMessages(11) OrElse Opt.WM_AllowSoundMessages(11) Then MSG_Log(Res.GetString(RS, Lang_G))
             End If
-            RemoteFistInit = 1
+            RemoteFirstInit = 1
         End If
 
         ' Fires once per disappearance: InterfacesIsNothing stays True until CreatePCC finds
@@ -515,7 +515,7 @@ Partial Friend Class Monitor
             ValuesInQueue(1600).UL = CV(2)
         End If
 
-        SetValuesInLablels()
+        SetValuesInLabels()
         CalculateHeightFont()
         Me.Invalidate()
         If Not InfTip Is Nothing AndAlso InfTip.IsShow Then
@@ -549,15 +549,15 @@ Partial Friend Class Monitor
         End If
 
         If InterfacesIsNothing Then
-            If Opt.HideWindowInterfasesIsNothing Then
+            If Opt.HideWindowInterfacesIsNothing Then
                 ' The flag records that this logic hid the window, so only a window it hid is
                 ' shown again automatically.
-                AutomaticalyHideWindowInterfaseIsNothing = True
+                AutomaticallyHideWindowInterfacesIsNothing = True
                 Me.Hide()
             End If
-        ElseIf Opt.HideWindowInterfasesIsNothing Then
-            If AutomaticalyHideWindowInterfaseIsNothing Then
-                AutomaticalyHideWindowInterfaseIsNothing = False
+        ElseIf Opt.HideWindowInterfacesIsNothing Then
+            If AutomaticallyHideWindowInterfacesIsNothing Then
+                AutomaticallyHideWindowInterfacesIsNothing = False
                 Me.Show()
             End If
         End If
@@ -565,7 +565,7 @@ Partial Friend Class Monitor
         If Not OSD Is Nothing Then OSD.Refresh(Opt.OSD_CountersQueue)
 
     End Sub
-    Private Sub SetValuesInLablels()
+    Private Sub SetValuesInLabels()
         Label(0).Text = GetValueString(Label(0).SelectedCounterIndex, Nothing, Nothing)
         Label(1).Text = GetValueString(Label(1).SelectedCounterIndex, Nothing, Nothing)
         Label(2).Text = GetValueString(Label(2).SelectedCounterIndex, Nothing, Nothing)

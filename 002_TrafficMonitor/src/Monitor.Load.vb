@@ -11,13 +11,13 @@ Partial Class Monitor
 
         SaveSelectedInterfaceName = CStr(CM_LastClickSelectIndex) 'Form_Load //must be nothing = CStr(-1)
 
-        SaveSF = -1 'Form_Load
-        SaveSI = -1 'Form_Load
+        SaveIE_ShowFlash = -1 'Form_Load
+        SaveIE_ShowImages = -1 'Form_Load
         NotResizeForm = True
 
         Me.StartPosition = FormStartPosition.Manual
 
-        FistStartUpCreateRectangles = True
+        FirstStartUpCreateRectangles = True
 
         CM = New mmvLibrary.mmvContextMenu.ContextMenu
 
@@ -348,7 +348,7 @@ Partial Class Monitor
             EraseReport()
         End If
 
-        SetValuesInLablels()
+        SetValuesInLabels()
 
         ScanTimer.Start()
 

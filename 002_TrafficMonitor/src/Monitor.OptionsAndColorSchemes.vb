@@ -66,7 +66,7 @@ START:
     End Class
     ''' <summary>
     ''' Any colour missing from the file falls back to the matching entry of
-    ''' ColorSchema_ColorByDefault. For example, a scheme with no stored colour 2 gets Color.Blue.
+    ''' ColorScheme_ColorByDefault. For example, a scheme with no stored colour 2 gets Color.Blue.
     ''' </summary>
     Friend Function ColorScheme_GetCSC(ByVal Name As String) As ColorSchemeClass
         Const Path As String = "Color"
@@ -75,14 +75,14 @@ START:
         ' The loop bound comes from Colors. If Colors grows, DefaultColors must grow with it, or
         ' the default lookup throws IndexOutOfRangeException.
         For Index As Integer = 0 To CSC.Colors.Length - 1
-            CSC.Colors(Index) = CType(Namespace_.GetValue(Path, Convert.ToString(Index), Me.ColorSchema_ColorByDefault(Index)), Color)
+            CSC.Colors(Index) = CType(Namespace_.GetValue(Path, Convert.ToString(Index), Me.ColorScheme_ColorByDefault(Index)), Color)
         Next
         Return CSC
     End Function
     ''' <summary>
     ''' Valid only for indexes 0 to 12. Any other index throws IndexOutOfRangeException.
     ''' </summary>
-    Friend Function ColorSchema_ColorByDefault(ByVal Index As Integer) As Color
+    Friend Function ColorScheme_ColorByDefault(ByVal Index As Integer) As Color
         Dim DefaultColors() As Color = New Color() {Color.Yellow, Color.Black, Color.Blue, Color.White, Color.Lime, _
                             Color.Black, Color.Blue, Color.Violet, Color.White, Color.Lime, _
                             Color.Red, Color.White, Color.Black}
@@ -98,7 +98,7 @@ START:
                ShowRemoteConnected As Boolean, NUD2 As Integer, MaxFontSize As Integer, AllowDrawBackColorInLabel As Boolean, AlphaBackColorInLabel As Integer, _
                FixSizeFont As Boolean, NUD8 As Integer, LabelFont As Font, ViewGWindow As Integer, IsOneLine As Boolean, SF_InLabel As Integer
         Friend SetTimeByCalculateMiddleValue As Integer, IsKbSet As Boolean, CB6 As Integer, ToEscapeFromMouse, UseAlphaWindow As Boolean, NUD10 As Integer, AtStartUpToTurn, HideAtIdleTimes As Boolean, NUD11 As Integer, FixSizeWindow, _
-               AllowMoveWindow, TopMostWindow, MagneticBorder As Boolean, NUD12 As Integer, RB_wState, CB3, NUD13 As Integer, HideWindowInterfasesIsNothing As Boolean, _
+               AllowMoveWindow, TopMostWindow, MagneticBorder As Boolean, NUD12 As Integer, RB_wState, CB3, NUD13 As Integer, HideWindowInterfacesIsNothing As Boolean, _
                 NUD24 As Integer, revTransparent As Boolean, NUD25, CB14, SoundVolume As Integer, AllowDelayHideMessageWindow As Boolean, NUD20 As Integer, AddMessageToLog As Boolean, MaxMessageInLog As Integer
         ''' <summary>
         ''' The WM_ arrays are declared with (13), so each holds 14 elements, indexes 0 to 13.

@@ -24,7 +24,7 @@ Partial Class Monitor
             ' A zero previous sample leaves no baseline to compare against, so the DL gauge shows
             ' all bars dim. 16 is above every row in the loop.
             If NI_SaveCST_CV1 = 0 OrElse Value_DL < Opt.NUD15 Then
-                NI_tempInt2 = 16
+                NI_LevelDL = 16
                 ' Idle DL ticks add one here, and idle UL ticks add one more when the CST gauge is
                 ' on. Active DL takes one off, while active UL resets it to 0. The gauges switch
                 ' to the plain form icon once it passes 10, for both tray icons.
@@ -35,15 +35,15 @@ Partial Class Monitor
                     ' The flag marks the hide as automatic, so only an automatic hide is undone
                     ' when traffic resumes.
                     If DelayHideWindow >= Opt.NUD11 AndAlso Me.Visible Then
-                        IsWindowHideAutomaticaly = True
+                        IsWindowHideAutomatically = True
                         Me.Hide()
                     End If
                 End If
             Else
                 'invert position
-                NI_tempInt2 = (15 - ((NI_SaveCST_CV1 * 5) \ Value_DL) * 2)
+                NI_LevelDL = (15 - ((NI_SaveCST_CV1 * 5) \ Value_DL) * 2)
                 If DelayHideNIPlaceGraph > 0 Then DelayHideNIPlaceGraph -= 1
-                If IsWindowHideAutomaticaly Then
+                If IsWindowHideAutomatically Then
                     DelayHideWindow = 0
                     Me.Show()
                 End If
@@ -53,11 +53,11 @@ Partial Class Monitor
             If Opt.NI_CST > 0 Then
                 'calculate progress UL
                 If NI_SaveCST_CV2 = 0 OrElse Value_UL < Opt.NUD15 Then
-                    NI_tempInt3 = 16
+                    NI_LevelUL = 16
                     DelayHideNIPlaceGraph += 1
                 Else
                     'invert position
-                    NI_tempInt3 = (15 - ((NI_SaveCST_CV2 * 5) \ Value_UL) * 2)
+                    NI_LevelUL = (15 - ((NI_SaveCST_CV2 * 5) \ Value_UL) * 2)
                     DelayHideNIPlaceGraph = 0
 
                 End If
@@ -74,13 +74,13 @@ Partial Class Monitor
                         ' Five bars at rows 14, 11, 8, 5 and 2, from bottom to top. A bar is lit
                         ' when its row is at or below the computed position.
                         For NI_tempInt = 14 To 1 Step -3
-                            If NI_tempInt >= NI_tempInt2 Then
+                            If NI_tempInt >= NI_LevelDL Then
                                 NI_tempPen = New Pen(Opt.Colors(49), 2)
                             Else
                                 NI_tempPen = New Pen(ControlPaint.Dark(Opt.Colors(49), 0.3), 2)
                             End If
 
-                            If NI_tempInt >= NI_tempInt3 Then
+                            If NI_tempInt >= NI_LevelUL Then
                                 NI_tempPen2 = New Pen(Opt.Colors(50), 2)
                             Else
                                 NI_tempPen2 = New Pen(ControlPaint.Dark(Opt.Colors(50), 0.3), 2)
@@ -127,30 +127,30 @@ Partial Class Monitor
             If Opt.NI_ICT > 0 Then
                 'calculate progress DL
                 If NI_SaveICT_CV1 = 0 OrElse Value_DL < Opt.NUD15 Then
-                    NI_tempInt2 = 8
+                    NI_LevelDL = 8
                 Else
                     ' Example: previous 1000, current 1000 gives 5 + 3 - 0 = 8, the middle row;
                     ' current 2000 gives (1000 * 5) \ 2000 = 2, so 5 + 3 - 6 = 2, the top row;
                     ' current 500 gives -5, so 23, clamped to 14. Each step moves three pixels, so
                     ' every result lands on one of the loop rows 14, 11, 8, 5 or 2.
-                    NI_tempInt2 = 5 + (3 - (((Value_DL - NI_SaveICT_CV1) * 5) \ Value_DL) * 3)
-                    If NI_tempInt2 < 2 Then
-                        NI_tempInt2 = 2
-                    ElseIf NI_tempInt2 > 14 Then
-                        NI_tempInt2 = 14
+                    NI_LevelDL = 5 + (3 - (((Value_DL - NI_SaveICT_CV1) * 5) \ Value_DL) * 3)
+                    If NI_LevelDL < 2 Then
+                        NI_LevelDL = 2
+                    ElseIf NI_LevelDL > 14 Then
+                        NI_LevelDL = 14
                     End If
                 End If
                 NI_SaveICT_CV1 = CV(1)
 
                 'calculate progress UL
                 If NI_SaveICT_CV2 = 0 OrElse Value_UL < Opt.NUD15 Then
-                    NI_tempInt3 = 8
+                    NI_LevelUL = 8
                 Else
-                    NI_tempInt3 = 5 + (3 - (((Value_UL - NI_SaveICT_CV2) * 5) \ Value_UL) * 3)
-                    If NI_tempInt3 < 2 Then
-                        NI_tempInt3 = 2
-                    ElseIf NI_tempInt3 > 14 Then
-                        NI_tempInt3 = 14
+                    NI_LevelUL = 5 + (3 - (((Value_UL - NI_SaveICT_CV2) * 5) \ Value_UL) * 3)
+                    If NI_LevelUL < 2 Then
+                        NI_LevelUL = 2
+                    ElseIf NI_LevelUL > 14 Then
+                        NI_LevelUL = 14
                     End If
                 End If
                 NI_SaveICT_CV2 = Value_UL
@@ -166,7 +166,7 @@ Partial Class Monitor
                             ' Only the row equal to the position is lit. The middle row uses
                             ' colour 56, rows below the middle use colour 55 and rows above use
                             ' colour 54. Other rows get the darkened version of their colour.
-                            If NI_tempInt = NI_tempInt2 Then
+                            If NI_tempInt = NI_LevelDL Then
                                 If NI_tempInt = 8 Then
                                     NI_tempPen = New Pen(Opt.Colors(56), 2)
                                 ElseIf NI_tempInt > 8 Then
@@ -184,7 +184,7 @@ Partial Class Monitor
                                 End If
                             End If
 
-                            If NI_tempInt = NI_tempInt3 Then
+                            If NI_tempInt = NI_LevelUL Then
                                 If NI_tempInt = 8 Then
                                     NI_tempPen2 = New Pen(Opt.Colors(56), 2)
                                 ElseIf NI_tempInt > 8 Then
@@ -272,8 +272,8 @@ Partial Class Monitor
         Dim cnt As Integer
 
         ' The flag is cleared first, so font heights are calculated only on the first paint.
-        If FistStartUpCreateRectangles Then
-            FistStartUpCreateRectangles = False
+        If FirstStartUpCreateRectangles Then
+            FirstStartUpCreateRectangles = False
             CalculateHeightFont()
         End If
         ' Runs on the first paint only. With AtStartUpToTurn, the window hides before anything is

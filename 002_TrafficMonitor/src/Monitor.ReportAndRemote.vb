@@ -476,7 +476,7 @@ Partial Class Monitor
     ''' Queue entries 7–9 and above 15 are kept only if a label shows that counter: labels 2–3 in
     ''' one-line mode, 0–3 otherwise. All other entries are always kept. Order is preserved.
     ''' </summary>
-    Friend Sub SearghCounterIndexInOSD_CountersQueue()
+    Friend Sub SearchCounterIndexInOSD_CountersQueue()
         Dim Found As Boolean
         Dim I As Integer
         Dim II As Integer
@@ -526,7 +526,7 @@ Partial Class Monitor
                     ' Showing and hiding swap OSD_Hide between two saved states, so each state
                     ' comes back when its visibility returns. On first start-up, the OSD stays
                     ' hidden.
-                    If Not FistStartUpCreateRectangles Then
+                    If Not FirstStartUpCreateRectangles Then
                         saveOSD_HideState = Opt.OSD_Hide
                         Opt.OSD_Hide = saveOSD_ShowState
                     Else
@@ -641,7 +641,7 @@ CreationXML:
 
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         Select Case m.Msg
-            Case &H11 : WM_QUERYENDSESSION = 1 'WM_QUERYENDSESSION
+            Case &H11 : EndSessionQueried = 1 'WM_QUERYENDSESSION
         End Select
         ' The flag is only recorded, and the message still reaches the base handler.
         MyBase.WndProc(m)
@@ -684,7 +684,7 @@ CreationXML:
             ' 20158 and 20159 from RemoteAccess both trigger a fresh state check. CheckRemoteState
             ' treats 20158 as connected and 20159 as not.
             If e.Entry.EventID = 20158 OrElse e.Entry.EventID = 20159 Then
-                RemoteFistInit = 1
+                RemoteFirstInit = 1
                 CheckRemoteState()
             End If
         End If
@@ -713,20 +713,20 @@ CreationXML:
             End If
         Next
         RemoteConnected = Connected
-        EF()
+        ApplyRemoteState()
     End Sub
 
-    Private Sub EF()
+    Private Sub ApplyRemoteState()
         WMC(12) = 0
         WM_12_Offset = 0
         WMC(13) = 0
         If RemoteConnected Then
-            ' Convert.ToInt32 maps True to 1 and False to 0, the same codes SI and SF accept, so
+            ' Convert.ToInt32 maps True to 1 and False to 0, the same codes IE_ShowImages and IE_ShowFlash accept, so
             ' the saved states can be passed back unchanged. Passing -1 only reads.
-            SaveSI = Convert.ToInt32(SI(-1))
-            SaveSF = Convert.ToInt32(SF(-1))
-            If Opt.RO_DI Then SI(0)
-            If Opt.RO_DF Then SF(0)
+            SaveIE_ShowImages = Convert.ToInt32(IE_ShowImages(-1))
+            SaveIE_ShowFlash = Convert.ToInt32(IE_ShowFlash(-1))
+            If Opt.RO_DI Then IE_ShowImages(0)
+            If Opt.RO_DF Then IE_ShowFlash(0)
 
             If Opt.RO_EraseCV12_13 Then
                 SaveLastCV_12 = 0
@@ -751,13 +751,13 @@ CreationXML:
         Else
             If Opt.RO_IFRestore Then
                 ' Restore is skipped when either saved state is -1.
-                If SaveSI = -1 Then Exit Sub
-                If SaveSF = -1 Then Exit Sub
-                SI(SaveSI)
-                SF(SaveSF)
+                If SaveIE_ShowImages = -1 Then Exit Sub
+                If SaveIE_ShowFlash = -1 Then Exit Sub
+                IE_ShowImages(SaveIE_ShowImages)
+                IE_ShowFlash(SaveIE_ShowFlash)
             Else
-                SI(1)
-                SF(1)
+                IE_ShowImages(1)
+                IE_ShowFlash(1)
             End If
 
             ' Time 15 is paused on disconnect only when both erase and stop are set.
@@ -770,16 +770,16 @@ CreationXML:
     Private Sub CM_Ex_PopupShow(ByVal sender As Object, ByVal e As EventArgs)
         Dim MenuItems As MenuItemsCollection = CM_Ex.MenuItems.Items
         ' Item 0 stands for images and item 1 for Flash.
-        MenuItems(0).Checked = SI(-1)
-        MenuItems(1).Checked = SF(-1)
+        MenuItems(0).Checked = IE_ShowImages(-1)
+        MenuItems(1).Checked = IE_ShowFlash(-1)
     End Sub
 
     Private Sub CM_Ex_SelectedItem(ByVal sender As Object, ByVal e As mmvLibrary.mmvContextMenu.MenuItem)
         Select Case e.Index
             Case 0
-                SI(Convert.ToInt32(e.Checked))
+                IE_ShowImages(Convert.ToInt32(e.Checked))
             Case 1
-                SF(Convert.ToInt32(e.Checked))
+                IE_ShowFlash(Convert.ToInt32(e.Checked))
         End Select
     End Sub
 
@@ -789,14 +789,14 @@ CreationXML:
     ''' <param name="state">1 - Включить, 0 - отключить, -1 - Проверить</param>
     ''' <returns>Только для state=-1. True - включено, False - отключено.</returns>
     ''' <remarks></remarks>
-    Friend Function SI(ByVal state As Integer) As Boolean
+    Friend Function IE_ShowImages(ByVal state As Integer) As Boolean
         'Реестр > ветка CurrentUser > ключ HKEY_CURRENT_USER\Software\Microsoft\Internet Explorer\Main\Display Inline Images > значение no
         Dim RK As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Internet Explorer\Main")
         'Трансляция изображения
         Select Case state
             Case 0 : RK.SetValue("Display Inline Images", "no")
             Case 1 : RK.SetValue("Display Inline Images", "yes")
-            Case -1 : SI = Convert.ToString(RK.GetValue("Display Inline Images", "no")) = "yes"
+            Case -1 : IE_ShowImages = Convert.ToString(RK.GetValue("Display Inline Images", "no")) = "yes"
         End Select
         RK.Close()
     End Function
@@ -807,7 +807,7 @@ CreationXML:
     ''' <param name="state">1 - Включить, 0 - отключить, -1 - Проверить</param>
     ''' <returns>Только для state=-1. True - включено, False - отключено.</returns>
     ''' <remarks></remarks>
-    Friend Function SF(ByVal state As Integer) As Boolean
+    Friend Function IE_ShowFlash(ByVal state As Integer) As Boolean
         'Реестр >  ветка "LocalMachine" > ключ HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Internet Explorer\ActiveX Compatibility\{D27CDB6E-AE6D-11cf-96B8-444553540000}\Compatibility Flags > значение 1024
         ' A check (-1) opens the key read-only, so it needs no right to write under LocalMachine.
         Dim RK As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Internet Explorer\ActiveX Compatibility\{D27CDB6E-AE6D-11cf-96B8-444553540000}", state <> -1)
@@ -815,7 +815,7 @@ CreationXML:
         Select Case state
             Case 0 : RK.SetValue("Compatibility Flags", 1024)
             Case 1 : RK.SetValue("Compatibility Flags", 0)
-            Case -1 : SF = Convert.ToInt32(RK.GetValue("Compatibility Flags")) = 0
+            Case -1 : IE_ShowFlash = Convert.ToInt32(RK.GetValue("Compatibility Flags")) = 0
         End Select
         RK.Close()
     End Function

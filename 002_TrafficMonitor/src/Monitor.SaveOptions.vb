@@ -115,7 +115,7 @@ Partial Class Monitor
                 Node.SetValue(SectionName, "RB_wState", Opt.RB_wState)
                 Node.SetValue(SectionName, "CB3", Opt.CB3)
                 Node.SetValue(SectionName, "NUD13", Opt.NUD13)
-                Node.SetValue(SectionName, "HideWindowInterfasesIsNothing", Opt.HideWindowInterfasesIsNothing)
+                Node.SetValue(SectionName, "HideWindowInterfasesIsNothing", Opt.HideWindowInterfacesIsNothing)
                 Node.SetValue(SectionName, "NUD24", Opt.NUD24)
                 Node.SetValue(SectionName, "revTransparent", Opt.revTransparent)
                 Node.SetValue(SectionName, "NUD25", Opt.NUD25)
@@ -227,7 +227,7 @@ Partial Class Monitor
         Loop
     End Sub
 
-    Private Sub NotifyIcons_1_2_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles NotifyIcon1.MouseUp, NotifyIcon2.MouseUp 'IsWindowHideAutomaticaly, AutomaticalyHideWindowInterfaseIsNothing
+    Private Sub NotifyIcons_1_2_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles NotifyIcon1.MouseUp, NotifyIcon2.MouseUp 'IsWindowHideAutomatically, AutomaticallyHideWindowInterfacesIsNothing
         'ContextMenu
         If e.Button = MouseButtons.Right Then
             CM.Show(Me, MousePosition)
@@ -237,7 +237,7 @@ Partial Class Monitor
             Visible = Not Visible
             ' A manual toggle from the tray clears both automatic-hide flags, so the window is now
             ' under the user's control.
-            IsWindowHideAutomaticaly = False : AutomaticalyHideWindowInterfaseIsNothing = False
+            IsWindowHideAutomatically = False : AutomaticallyHideWindowInterfacesIsNothing = False
             ' Under the single-line If rule, Activate, Show and the DelayHideWindow reset all
             ' belong to the visible branch. Only the FreeMemory call runs when the window is
             ' hidden.

@@ -410,7 +410,7 @@ Partial Friend Class Monitor
             End Select
             .ComboBox3.SelectedIndex = Opt.CB3
             .NumericUpDown13.Value = Opt.NUD13
-            .CheckBox23.Checked = Opt.HideWindowInterfasesIsNothing
+            .CheckBox23.Checked = Opt.HideWindowInterfacesIsNothing
             .ComboBox14.SelectedIndex = Opt.CB14
             ' Exactly 14 elements are copied, so both the source and target arrays need at least
             ' 14 entries or Array.Copy throws ArgumentException.
@@ -487,8 +487,8 @@ Partial Friend Class Monitor
             .CheckBox50.Checked = Opt.StartUpAutoEraseCV15
             .NumericUpDown23.Value = Opt.AutoEraseDL_UL_MaxSet
             .CheckBox32.Checked = Opt.AutoEraseDL_UL_Max
-            .CheckBox51.Checked = SI(-1)
-            .CheckBox52.Checked = SF(-1)
+            .CheckBox51.Checked = IE_ShowImages(-1)
+            .CheckBox52.Checked = IE_ShowFlash(-1)
             ' The target must be at least as long as Opt.Colors, or Array.Copy throws
             ' ArgumentException.
             Array.Copy(Opt.Colors, .Colors, Opt.Colors.Length)

@@ -112,7 +112,7 @@ Partial Friend Class Monitor
     Friend InterfacesIsNothing As Boolean
     Private SaveWindowPosition As System.Drawing.Point
 
-    Private tempC0, tempC1 As Long 'Обе переменные как src и dst в определённой последовательности данные
+    Private BaseValueC0, BaseValueC1 As Long 'Обе переменные как src и dst в определённой последовательности данные
 
     Private SelectedInterfaceIndex As Integer
     Private InfTipSaveCursorPos As Integer
@@ -134,10 +134,10 @@ Partial Friend Class Monitor
     Private DelayHideNIPlaceGraph As Integer
     Private SaveFormBounds As System.Drawing.Rectangle
     Private HideInST_Time As Integer
-    Private IsWindowHideAutomaticaly As Boolean
+    Private IsWindowHideAutomatically As Boolean
     Private DelayHideWindow As Integer
     Private CM_FastOptions As mmvLibrary.mmvContextMenu.ContextMenu
-    Private AutomaticalyHideWindowInterfaseIsNothing As Boolean 'Автоском при отсутсвие интерфеса
+    Private AutomaticallyHideWindowInterfacesIsNothing As Boolean 'Автоском при отсутсвие интерфеса
     Private InfCursorPos(30) As Integer
     Private WarningMessage_Timer As System.Windows.Forms.Timer
     Private WarningMessageIsShow As Boolean
@@ -145,7 +145,7 @@ Partial Friend Class Monitor
     Private DXSound As mmvLibrary.HelperClasses.DXSound
     Private DelayHideWarningMessage_Timer As System.Windows.Forms.Timer
     Private WarningMessageQueue As Queue 'Сообщения что произошло на TM
-    Private FistStartUpCreateRectangles As Boolean 'Для обхода при запуске ф-ии CreateRectangles()
+    Private FirstStartUpCreateRectangles As Boolean 'Для обхода при запуске ф-ии CreateRectangles()
     Private tempWMS As WarningMessageStructure 'Временная переменная для работы с Queue
 
     Private RefreshNI As System.Threading.Thread ' Для обновления информации в окошке в трейе
@@ -168,9 +168,9 @@ Partial Friend Class Monitor
     Private tt_Index As Integer 'Индекс для тултипа
     Private tt_SaveXPos, tt_SaveYPos As Integer
     Private tt_Text As String
-    Private FistInitCounters As Byte 'При первом подклучение сетевух не будет показыватся тултип об ошибки при подключений интерфейса
+    Private FirstInitCounters As Byte 'При первом подклучение сетевух не будет показыватся тултип об ошибки при подключений интерфейса
 
-    Private WM_QUERYENDSESSION As Byte
+    Private EndSessionQueried As Byte
 
     Private sbCounter As Integer 'Номер соединения (поле в строке таблицы состояния)
     Private NameCounters() As String
@@ -228,16 +228,16 @@ Partial Friend Class Monitor
     Private sysEL As System.Diagnostics.EventLog
 
     Private RemoteConnected As Boolean
-    Private SaveSI, SaveSF As Integer
+    Private SaveIE_ShowImages, SaveIE_ShowFlash As Integer
     Private saveRemoteConnected As Boolean
-    Private RemoteFistInit As Byte
+    Private RemoteFirstInit As Byte
 
     Private CM_Ex As mmvLibrary.mmvContextMenu.ContextMenu
 
     Private NI_tempPen As System.Drawing.Pen
     Private NI_tempSB As System.Drawing.SolidBrush
     Private NI_tempPen2 As System.Drawing.Pen
-    Private NI_tempInt, NI_tempInt2, NI_tempInt3 As Integer
+    Private NI_tempInt, NI_LevelDL, NI_LevelUL As Integer
     Private NI_Blink As Boolean
     Private NI_tempRect As System.Drawing.Rectangle
     Private NI_Place As System.Drawing.Bitmap
@@ -557,10 +557,10 @@ Partial Friend Class Monitor
     End Sub
 
     Private Sub Monitor_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        ' Asking the user is skipped whenever WM_QUERYENDSESSION is nonzero. On No, the return
+        ' Asking the user is skipped whenever EndSessionQueried is nonzero. On No, the return
         ' leaves threads and timers running and nothing is saved.
         If Opt.GiveOutInquiryClosingProgram AndAlso _
-           (WM_QUERYENDSESSION = 0) AndAlso _
+           (EndSessionQueried = 0) AndAlso _
            MsgBox(Res.GetString("2", Lang_G), MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then
 
             e.Cancel = True

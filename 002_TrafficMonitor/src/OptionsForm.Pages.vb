@@ -163,7 +163,7 @@ Partial Friend Class OptionsForm
             .RB_wState = CheckedIndex(.RB_wState, RadioButton1, RadioButton2, RadioButton29)
             .CB3 = ComboBox3.SelectedIndex
             .NUD13 = NumericUpDown13.Value
-            .HideWindowInterfasesIsNothing = CheckBox23.Checked
+            .HideWindowInterfacesIsNothing = CheckBox23.Checked
             .CB14 = ComboBox14.SelectedIndex
             Array.Copy(WM_AllowSoundMessages, .WM_AllowSoundMessages, 14)
             Array.Copy(WM_PathSounds, .WM_PathSounds, 14)
@@ -240,8 +240,8 @@ Partial Friend Class OptionsForm
                 .CreatePCC()
             End If
             ' Registry values, written only when changed.
-            If CheckBox51.Checked <> .SI(-1) Then .SI(If(CheckBox51.Checked, 1, 0))
-            If CheckBox52.Checked <> .SF(-1) Then .SF(If(CheckBox52.Checked, 1, 0))
+            If CheckBox51.Checked <> .IE_ShowImages(-1) Then .IE_ShowImages(If(CheckBox51.Checked, 1, 0))
+            If CheckBox52.Checked <> .IE_ShowFlash(-1) Then .IE_ShowFlash(If(CheckBox52.Checked, 1, 0))
             ' Does nothing for the language in use; a new one also renews the texts of this dialog.
             If ComboBoxEx2.SelectedIndex >= 0 Then .ChangeLanguage(ComboBoxEx2.Text)
             .SaveOptions()

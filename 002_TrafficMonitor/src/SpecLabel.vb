@@ -267,7 +267,7 @@ Class SpecLabel
         If e.Index < 30 Then
             _SelectedCounterIndex = e.Index                                 ' устанавливаем счетчкик для данной строки лейбла
             Me.Text = refMonitor.GetValueString(_SelectedCounterIndex, Nothing, Nothing)      ' получаем начальное значение параметра счетчика
-            refMonitor.SearghCounterIndexInOSD_CountersQueue()                       ' обновляем список счетчиков
+            refMonitor.SearchCounterIndexInOSD_CountersQueue()                       ' обновляем список счетчиков
             refMonitor.CalculateHeightFont()                                ' пересчитываем величину шрифта
         End If
 
