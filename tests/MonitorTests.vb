@@ -36,8 +36,12 @@ Imports Traffic_Monitor
         Dim Boxes As New List(Of Form)
         Dim Closer As New Threading.Thread(Sub()
                                                Do While Application.OpenForms.OfType(Of Monitor)().Count() = 0
-                                                   Dim Box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.GetType().Name.Contains("MessageBox") AndAlso Not Boxes.Contains(F))
-                                                   If Box IsNot Nothing AndAlso Box.IsHandleCreated Then Boxes.Add(Box) : OnUI(Box, Sub() Box.Close())
+                                                   ' A box closed before its loop runs stays open: it is closed again until it has gone.
+                                                   Dim Box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.GetType().Name.Contains("MessageBox"))
+                                                   If Box IsNot Nothing AndAlso Box.IsHandleCreated Then
+                                                       If Not Boxes.Contains(Box) Then Boxes.Add(Box)
+                                                       OnUI(Box, Sub() Box.Close())
+                                                   End If
                                                    Threading.Thread.Sleep(200)
                                                Loop
                                            End Sub) With {.IsBackground = True}
