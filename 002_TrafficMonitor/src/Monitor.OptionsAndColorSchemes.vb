@@ -5,7 +5,7 @@ Partial Class Monitor
 #Region " OOP - Classes : Options & ColorScheme "
 
 
-#Region " Resourse \ ColorScheme "
+#Region " Resource \ ColorScheme "
     ''' <summary>
     ''' Builds the colour-scheme settings file in the program folder. AutoSave is off, so changes
     ''' reach the file only when the resource is saved explicitly.
