@@ -16,10 +16,6 @@ Namespace mmvLibrary.HelperClasses
         Private Active As String
         Public AutoSave As Boolean
 
-        Public Sub New()
-            Me.New(Application.StartupPath)
-        End Sub
-
         Public Sub New(ByVal DirPath As String)
             Folder = DirPath
         End Sub
